@@ -1,0 +1,36 @@
+Imports System.ComponentModel
+
+''' <summary>
+''' The address grid of MainForm: a DataGridView, with two differences of Mono's from Windows made
+''' good, since MainForm relies on them: Mono adds a table row as soon as the current cell moves
+''' into the new-row placeholder of a bound grid, and raises no RowsAdded for the rows that binding
+''' and the bound table add (MainForm renumbers the No column there).
+''' </summary>
+Public Class DataGridViewEx
+    Inherits System.Windows.Forms.DataGridView
+
+    Private Pv_BindingList As IBindingList
+
+    Protected Overrides Sub OnUserAddedRow(ByVal e As DataGridViewRowEventArgs)
+    End Sub
+
+    Protected Overrides Sub OnDataSourceChanged(ByVal e As EventArgs)
+        MyBase.OnDataSourceChanged(e)
+
+        If Pv_BindingList IsNot Nothing Then
+            RemoveHandler Pv_BindingList.ListChanged, AddressOf BindingList_ListChanged
+        End If
+        Pv_BindingList = TryCast(ListBindingHelper.GetList(Me.DataSource, Me.DataMember), IBindingList)
+        If Pv_BindingList IsNot Nothing Then
+            AddHandler Pv_BindingList.ListChanged, AddressOf BindingList_ListChanged
+        End If
+        Me.OnRowsAdded(New DataGridViewRowsAddedEventArgs(0, Me.RowCount))
+    End Sub
+
+    Private Sub BindingList_ListChanged(ByVal sender As Object, ByVal e As ListChangedEventArgs)
+        If e.ListChangedType = ListChangedType.ItemAdded Then
+            Me.OnRowsAdded(New DataGridViewRowsAddedEventArgs(e.NewIndex, 1))
+        End If
+    End Sub
+
+End Class
