@@ -1904,7 +1904,7 @@ Public Class MainForm
                             ' Runs even when the user cancels at the sheet prompt, so the workbook
                             ' is closed and Excel quits on that path too.
                             If Not WS Is Nothing Then
-                                System.Runtime.InteropServices.Marshal. _
+                                If System.Runtime.InteropServices.Marshal.IsComObject(WS) Then System.Runtime.InteropServices.Marshal. _
                                     ReleaseComObject(WS)
                                 WS = Nothing
                             End If
@@ -1915,7 +1915,7 @@ Public Class MainForm
                             Try
                                 XDRSheets.Close()
                             Finally
-                                System.Runtime.InteropServices.Marshal. _
+                                If System.Runtime.InteropServices.Marshal.IsComObject(XDRSheets) Then System.Runtime.InteropServices.Marshal. _
                                     ReleaseComObject(XDRSheets)
                                 XDRSheets = Nothing
 
@@ -1925,7 +1925,7 @@ Public Class MainForm
 
                 Finally
                     If Not XDRBook Is Nothing Then
-                        System.Runtime.InteropServices.Marshal. _
+                        If System.Runtime.InteropServices.Marshal.IsComObject(XDRBook) Then System.Runtime.InteropServices.Marshal. _
                             ReleaseComObject(XDRBook)
                         XDRBook = Nothing
                     End If
@@ -1938,7 +1938,7 @@ Public Class MainForm
                         XDRAppAdd.DisplayAlerts = False
                         XDRAppAdd.Quit()
                     Finally
-                        System.Runtime.InteropServices.Marshal. _
+                        If System.Runtime.InteropServices.Marshal.IsComObject(XDRAppAdd) Then System.Runtime.InteropServices.Marshal. _
                             ReleaseComObject(XDRAppAdd)
                         XDRAppAdd = Nothing
                     End Try
@@ -2249,7 +2249,7 @@ Public Class MainForm
                         Finally
 
                             If Not XDRSheet Is Nothing Then
-                                System.Runtime.InteropServices.Marshal. _
+                                If System.Runtime.InteropServices.Marshal.IsComObject(XDRSheet) Then System.Runtime.InteropServices.Marshal. _
                                     ReleaseComObject(XDRSheet)
                                 XDRSheet = Nothing
 
@@ -2263,7 +2263,7 @@ Public Class MainForm
                                 Try
                                     XDRSheets.Close()
                                 Finally
-                                    System.Runtime.InteropServices.Marshal. _
+                                    If System.Runtime.InteropServices.Marshal.IsComObject(XDRSheets) Then System.Runtime.InteropServices.Marshal. _
                                         ReleaseComObject(XDRSheets)
                                     XDRSheets = Nothing
                                 End Try
@@ -2273,7 +2273,7 @@ Public Class MainForm
                 Finally
                     If openflg = False Then
                         If Not XDRBook Is Nothing Then
-                            System.Runtime.InteropServices.Marshal. _
+                            If System.Runtime.InteropServices.Marshal.IsComObject(XDRBook) Then System.Runtime.InteropServices.Marshal. _
                                 ReleaseComObject(XDRBook)
                             XDRBook = Nothing
                         End If
@@ -2285,7 +2285,7 @@ Public Class MainForm
                         Try
                             XDRAppAdd.Quit()
                         Finally
-                            System.Runtime.InteropServices.Marshal.ReleaseComObject(XDRAppAdd)
+                            If System.Runtime.InteropServices.Marshal.IsComObject(XDRAppAdd) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(XDRAppAdd)
                             XDRAppAdd = Nothing
 
                         End Try

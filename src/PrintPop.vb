@@ -111,8 +111,11 @@ Public Class PrintPop
 
     Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs) Handles PrintDocument1.PrintPage
 
-        Dim LabelW As Single = e.PageBounds.Width / Pc_LabelCols
-        Dim LabelH As Single = e.PageBounds.Height / Pc_LabelRows
+        ' Drawn in points (PageBounds is in hundredths of an inch): Mono's printing places text in
+        ' points whatever the page unit, and lines as the unit says.
+        e.Graphics.PageUnit = GraphicsUnit.Point
+        Dim LabelW As Single = e.PageBounds.Width * 0.72! / Pc_LabelCols
+        Dim LabelH As Single = e.PageBounds.Height * 0.72! / Pc_LabelRows
 
         Using LabelFont As New Font("MS UI Gothic", 11.0!)
             Dim LineH As Single = LabelFont.GetHeight(e.Graphics)
@@ -127,7 +130,7 @@ Public Class PrintPop
                 Dim Y As Single = (Pos \ Pc_LabelCols) * LabelH
 
                 ' 〒 and the postal code, then 住所１ to 住所３ and 宛名１ to 宛名３; empty fields are left out.
-                Dim LineY As Single = Y + 20
+                Dim LineY As Single = Y + 15
                 For cI As Integer = 1 To 7
                     Dim LineText As String = Convert.ToString(Row.Cells(cI).Value)
                     If LineText = String.Empty Then
@@ -136,7 +139,7 @@ Public Class PrintPop
                     If cI = 1 Then
                         LineText = "〒" & LineText
                     End If
-                    e.Graphics.DrawString(LineText, LabelFont, Brushes.Black, X + 30, LineY)
+                    e.Graphics.DrawString(LineText, LabelFont, Brushes.Black, X + 20, LineY)
                     LineY += LineH
                 Next
 

@@ -114,16 +114,16 @@ Public Class Ui
             Handled.Add(Dialog)
             Dim MessageField As FieldInfo = Dialog.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
             Seen.Add(If(MessageField Is Nothing, Dialog.Text, CStr(MessageField.GetValue(Dialog))))
-            Try
-                If Answers.Count = 0 Then
-                    Dialog.DialogResult = DialogResult.Cancel
-                Else
-                    Answers.Dequeue()(Dialog)
-                End If
-            Catch ex As Exception
-                AnswerError = ex
-                Dialog.DialogResult = DialogResult.Cancel
-            End Try
+            ' Answered after this tick returns, so that a dialog the answer opens gets its own tick.
+            Dim Handler As Action(Of Form) = If(Answers.Count = 0, Sub(Unexpected) Unexpected.DialogResult = DialogResult.Cancel, Answers.Dequeue())
+            Dialog.BeginInvoke(New MethodInvoker(Sub()
+                                                     Try
+                                                         Handler(Dialog)
+                                                     Catch ex As Exception
+                                                         AnswerError = ex
+                                                         Dialog.DialogResult = DialogResult.Cancel
+                                                     End Try
+                                                 End Sub))
             Exit For
         Next
     End Sub
