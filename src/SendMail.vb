@@ -682,8 +682,9 @@ Public Class SendMail
                 'SMTPサーバーを指定してSmtpClientを生成するので必要
                 SendMailClient.DeliveryMethod = SmtpDeliveryMethod.Network
                 ' A 1 ms idle time lets the pooled SMTP connection close almost at once instead of
-                ' lingering between per-recipient clients.
-                SendMailClient.ServicePoint.MaxIdleTime = 1
+                ' lingering between per-recipient clients. Mono has no ServicePoint for SMTP (it
+                ' throws NotImplementedException) and closes the connection after each message.
+                If Type.GetType("Mono.Runtime") Is Nothing Then SendMailClient.ServicePoint.MaxIdleTime = 1
 
                 '****************************************************
                 'SMTP認証を行う

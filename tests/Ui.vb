@@ -35,6 +35,14 @@ Public Class Ui
     End Sub
 
     ''' <summary>
+    ''' What the program does when it is idle, as between two clicks of the user.
+    ''' </summary>
+    Public Shared Sub Idle()
+        Application.DoEvents()
+        My.MyApplication.EnableDialogOwners(Nothing, EventArgs.Empty)
+    End Sub
+
+    ''' <summary>
     ''' A new empty application-data folder (so a new base path) and the Desktop folder that
     ''' SendMail changes to.
     ''' </summary>
@@ -96,6 +104,8 @@ Public Class Ui
         Dim Timer As New System.Windows.Forms.Timer With {.Interval = 100}
         AddHandler Timer.Tick, AddressOf AnswerDialog
         Timer.Start()
+        ' As the program's start does.
+        AddHandler Application.Idle, AddressOf My.MyApplication.EnableDialogOwners
         Do
             Dim Item As Action = Nothing
             If Work.TryTake(Item, 20) Then

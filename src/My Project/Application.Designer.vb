@@ -5,6 +5,7 @@ Namespace My
 
         Protected Overrides Sub OnCreateMainForm()
             Me.MainForm = Global.ATENAKUN.MainForm
+            AddHandler System.Windows.Forms.Application.Idle, AddressOf EnableDialogOwners
         End Sub
 
     End Class
