@@ -1,15 +1,20 @@
 Imports System.ComponentModel
 
 ''' <summary>
-''' The address grid of MainForm: a DataGridView, with two differences of Mono's from Windows made
+''' The address grid of MainForm: a DataGridView, with the differences of Mono's from Windows made
 ''' good, since MainForm relies on them: Mono adds a table row as soon as the current cell moves
-''' into the new-row placeholder of a bound grid, and raises no RowsAdded for the rows that binding
-''' and the bound table add (MainForm renumbers the No column there).
+''' into the new-row placeholder of a bound grid, raises no RowsAdded for the rows that binding
+''' and the bound table add (MainForm renumbers the No column there), and removes a bound row from
+''' the grid alone, leaving it in the table.
 ''' </summary>
 Public Class DataGridViewEx
     Inherits System.Windows.Forms.DataGridView
 
     Private Pv_BindingList As IBindingList
+
+    Protected Overrides Function CreateRowsInstance() As DataGridViewRowCollection
+        Return New BoundRowCollection(Me)
+    End Function
 
     Protected Overrides Sub OnUserAddedRow(ByVal e As DataGridViewRowEventArgs)
     End Sub
@@ -32,5 +37,22 @@ Public Class DataGridViewEx
             Me.OnRowsAdded(New DataGridViewRowsAddedEventArgs(e.NewIndex, 1))
         End If
     End Sub
+
+    Private Class BoundRowCollection
+        Inherits DataGridViewRowCollection
+
+        Public Sub New(ByVal Grid As DataGridView)
+            MyBase.New(Grid)
+        End Sub
+
+        Public Overrides Sub Remove(ByVal dataGridViewRow As DataGridViewRow)
+            Dim Item As DataRowView = TryCast(dataGridViewRow.DataBoundItem, DataRowView)
+            If Item Is Nothing Then
+                MyBase.Remove(dataGridViewRow)
+            Else
+                Item.Delete()
+            End If
+        End Sub
+    End Class
 
 End Class

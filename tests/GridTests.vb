@@ -1,0 +1,97 @@
+Imports System.Reflection
+
+Public Class GridTests
+
+    ''' <summary>
+    ''' Latin text: Mono's X11 clipboard keeps only Latin-1 in the plain-text format that the grid copies.
+    ''' </summary>
+    Private Shared Function ShowMainWithRows(ByVal Count As Integer) As MainForm
+        Dim Lines As IEnumerable(Of String) = Enumerable.Range(1, Count).Select(Function(i) String.Format("""{0}00-000{0}"",""Addr{0}"","""","""",""Name{0}"","""","""","""",""m{0}@example.com""", i))
+        File.WriteAllText(Path.Combine(Ui.NewBase(), WelratorConst.AtenaRecent), String.Join(vbCrLf, Lines) & vbCrLf, Encoding.GetEncoding(932))
+        Return Ui.ShowMain(DialogResult.Yes)
+    End Function
+
+    Private Shared Function Column(ByVal Main As MainForm, ByVal Index As Integer) As String
+        Return String.Join(",", Enumerable.Range(0, Main.dgvMeisai.RowCount - 1).Select(Function(r) Convert.ToString(Main.dgvMeisai.Item(Index, r).Value)))
+    End Function
+
+    Private Shared Sub SelectRows(ByVal Main As MainForm, ByVal ParamArray Rows() As Integer)
+        Main.dgvMeisai.ClearSelection()
+        For Each r As Integer In Rows
+            Main.dgvMeisai.Rows(r).Selected = True
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' A key pressed in the grid, as the grid raises it.
+    ''' </summary>
+    Private Shared Sub PressKey(ByVal Main As MainForm, ByVal Key As Keys)
+        GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Main.dgvMeisai, New Object() {New KeyEventArgs(Key)})
+    End Sub
+
+    <Fact>
+    Public Sub ClearEmptiesTheGridAfterYesOnly()
+        Ui.Run(Sub()
+                   Dim Main As MainForm = ShowMainWithRows(2)
+                   Ui.Answer(DialogResult.No)
+                   Main.btnClear.PerformClick()
+                   Assert.Equal(3, Main.dgvMeisai.RowCount)
+
+                   Ui.Answer(DialogResult.Yes)
+                   Main.btnClear.PerformClick()
+                   Assert.Equal(1, Main.dgvMeisai.RowCount)
+                   Assert.Equal(3, Ui.Seen.Count)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub RowMenuPastesInsertsAndDeletesRowsAndRenumbers()
+        Ui.Run(Sub()
+                   Dim Main As MainForm = ShowMainWithRows(3)
+                   SelectRows(Main, 0, 1)
+                   Main.ToolStripMenuItem1.PerformClick()
+                   Main.dgvMeisai.CurrentCell = Main.dgvMeisai.Item(1, 2)
+                   Main.ToolStripMenuItem2.PerformClick()
+                   Assert.Equal("1,2,3,4", Column(Main, 0))
+                   Assert.Equal("Addr1,Addr2,Addr1,Addr2", Column(Main, 2))
+                   Assert.Equal("m1@example.com,m2@example.com,m1@example.com,m2@example.com", Column(Main, 9))
+
+                   SelectRows(Main, 1, 2)
+                   Main.ToolStripMenuItem3.PerformClick()
+                   Assert.Equal("1,2,3,4,5,6", Column(Main, 0))
+                   Assert.Equal("Addr1,,,Addr2,Addr1,Addr2", Column(Main, 2))
+
+                   SelectRows(Main, 0, 3)
+                   Ui.Answer(DialogResult.OK)
+                   Main.ToolStripMenuItem4.PerformClick()
+                   Assert.Equal("1,2,3,4", Column(Main, 0))
+                   Assert.Equal(",,Addr1,Addr2", Column(Main, 2))
+
+                   ' What the grid shows is what is saved for the next start.
+                   Main.Close()
+                   Assert.Equal(4, File.ReadAllLines(Path.Combine(WelratorFunc.GetBasePath(), WelratorConst.AtenaRecent)).Length)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CellKeysCopyPasteAndBlankCells()
+        Ui.Run(Sub()
+                   Dim Main As MainForm = ShowMainWithRows(2)
+                   Main.dgvMeisai.ClearSelection()
+                   Main.dgvMeisai.CurrentCell = Main.dgvMeisai.Item(2, 0)
+                   PressKey(Main, Keys.Control Or Keys.C)
+                   Main.dgvMeisai.CurrentCell = Main.dgvMeisai.Item(3, 1)
+                   PressKey(Main, Keys.Control Or Keys.V)
+                   Assert.Equal("Addr1", Main.dgvMeisai.Item(3, 1).Value)
+
+                   Main.dgvMeisai.CurrentCell = Main.dgvMeisai.Item(5, 0)
+                   PressKey(Main, Keys.Control Or Keys.D)
+                   Main.dgvMeisai.CurrentCell = Main.dgvMeisai.Item(9, 1)
+                   PressKey(Main, Keys.Delete)
+                   Assert.Equal(",Name2", Column(Main, 5))
+                   Assert.Equal("m1@example.com,", Column(Main, 9))
+                   Assert.Equal(3, Main.dgvMeisai.RowCount)
+               End Sub)
+    End Sub
+
+End Class
