@@ -22,4 +22,30 @@ Public Class StartTests
                End Sub)
     End Sub
 
+    <Fact>
+    Public Sub StartShowsAnEmptyGridAfterNo()
+        Ui.Run(Sub()
+                   WriteRecent(Ui.NewBase(), """100-0001"",""東京都"","""","""",""山田太郎"","""","""","""",""""")
+                   Dim Main As MainForm = Ui.ShowMain(DialogResult.No)
+                   Assert.Equal(1, Main.dgvMeisai.RowCount)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub QuitThanksTheUserAndSavesTheListForTheNextStart()
+        Ui.Run(Sub()
+                   Dim Base As String = Ui.NewBase()
+                   WriteRecent(Base, """100-0001"",""東京都"","""","""",""山田太郎"","""","""","""",""""")
+                   Dim Main As MainForm = Ui.ShowMain(DialogResult.Yes)
+                   Main.dgvMeisai.Item(2, 0).Value = "東京都千代田区"
+                   Ui.Answer(DialogResult.OK)
+                   Main.btnQuit.PerformClick()
+
+                   Assert.StartsWith("簡単ラベル印刷『宛名くんPlus』を終了します。", Ui.Seen.Last)
+                   Assert.False(Main.Visible)
+                   Assert.Equal("""100-0001"",""東京都千代田区"","""","""",""山田太郎"","""","""","""",""""" & vbCrLf,
+                                File.ReadAllText(Path.Combine(Base, WelratorConst.AtenaRecent), Encoding.GetEncoding(932)))
+               End Sub)
+    End Sub
+
 End Class

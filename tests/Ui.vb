@@ -84,7 +84,7 @@ Public Class Ui
                              Failure = AnswerError
                          End If
                      Catch ex As Exception
-                         Failure = ex
+                         Failure = If(AnswerError, ex)
                      Finally
                          For Each Open As Form In Application.OpenForms.Cast(Of Form).ToList
                              Open.Dispose()
