@@ -153,7 +153,7 @@ Partial Class CsvForm
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.Color.Indigo
-        Me.ClientSize = New System.Drawing.Size(575, 250)
+        Me.ClientSize = New System.Drawing.Size(575, 255)
         Me.ControlBox = False
         Me.Controls.Add(Me.lblMsg)
         Me.Controls.Add(Me.lblStyleSelect)
