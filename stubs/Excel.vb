@@ -47,7 +47,7 @@ Namespace Global.Excel
 
         Public ReadOnly Property Worksheets() As Sheets
             Get
-                Return New Sheets(Book)
+                Return Me.Sheets
             End Get
         End Property
 
