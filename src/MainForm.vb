@@ -414,6 +414,7 @@ Public Class MainForm
 
                 Dim setupDlg As New SetupForm
                 setupDlg.ShowDialog()
+                setupDlg.Dispose()
             End If
 
 
@@ -449,6 +450,7 @@ Public Class MainForm
                 Application.Exit()
             End If
             If csvDlg.RetCd <> 0 Then
+                csvDlg.Dispose()
                 Exit Sub
             End If
             ' A StyleNo that does not parse leaves Pv_SelectNo at 0, so the lookup is for "000"
@@ -456,6 +458,7 @@ Public Class MainForm
             Dim Work As Boolean = Integer.TryParse(csvDlg.StyleNo, Pv_SelectNo)
             Pv_SelectFile = csvDlg.FileName
             Pv_TitleFlg = csvDlg.TitleFlg
+            csvDlg.Dispose()
 
             If btnName = "btnInput" Then
                 '全項目のフラグを取得し組み立て（読み込み時）
@@ -681,6 +684,7 @@ Public Class MainForm
                 Application.Exit()
             ElseIf sendmailDlg.RetCd <> 0 Then
             End If
+            sendmailDlg.Dispose()
 
         Catch ex As Exception
             log.Error(ex.Message)
@@ -804,6 +808,7 @@ Public Class MainForm
                 Application.Exit()
             ElseIf printpopupDlg.RetCd <> 0 Then
             End If
+            printpopupDlg.Dispose()
 
 
         Catch ex As Exception
@@ -820,6 +825,7 @@ Public Class MainForm
             Dim v As New VerForm
             v.ProcKbn = "0"
             v.ShowDialog()
+            v.Dispose()
             ' Runs again after the dialog to reread customer information and reset the title and
             ' labels.
             Me.InitializeForm()
@@ -897,14 +903,14 @@ Public Class MainForm
                 If e.KeyCode = Keys.C AndAlso e.Control Then
                     'コピー
                     System.Windows.Forms.Clipboard.SetDataObject(Me.dgvMeisai.GetClipboardContent())
-                    System.Windows.Forms.Clipboard.SetDataObject(System.Windows.Forms.Clipboard.GetData(System.Windows.Forms.DataFormats.Text))
+                    System.Windows.Forms.Clipboard.SetDataObject(System.Windows.Forms.Clipboard.GetData(System.Windows.Forms.DataFormats.UnicodeText))
                     Pv_CopyMode = True
                     e.Handled = True
                 End If
                 If e.KeyCode = Keys.X AndAlso e.Control Then
                     '切り取り
                     System.Windows.Forms.Clipboard.SetDataObject(Me.dgvMeisai.GetClipboardContent())
-                    System.Windows.Forms.Clipboard.SetDataObject(System.Windows.Forms.Clipboard.GetData(System.Windows.Forms.DataFormats.Text))
+                    System.Windows.Forms.Clipboard.SetDataObject(System.Windows.Forms.Clipboard.GetData(System.Windows.Forms.DataFormats.UnicodeText))
                     Pv_CopyMode = False
                     e.Handled = True
                 End If
@@ -1035,7 +1041,7 @@ Public Class MainForm
 
         Try
             System.Windows.Forms.Clipboard.SetDataObject(Me.dgvMeisai.GetClipboardContent())
-            System.Windows.Forms.Clipboard.SetDataObject(System.Windows.Forms.Clipboard.GetData(System.Windows.Forms.DataFormats.Text))
+            System.Windows.Forms.Clipboard.SetDataObject(System.Windows.Forms.Clipboard.GetData(System.Windows.Forms.DataFormats.UnicodeText))
 
             ' Only the mode flag differs between cut and copy; the clipboard handling is the same.
             If sender.name = "ToolStripMenuItem0" Then

@@ -54,7 +54,10 @@ Public Class PrintPop
     Private Sub btnPreview_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPreview.Click
 
         Try
+            ' Mono leaves the preview's controller on the document; 印刷 needs the one it had.
+            Dim Controller As PrintController = PrintDocument1.PrintController
             PrintPreviewDialog1.ShowDialog()
+            PrintDocument1.PrintController = Controller
 
         Catch ex As Exception
             MessageBox.Show(ex.Message, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)

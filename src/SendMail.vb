@@ -304,6 +304,7 @@ Public Class SendMail
                 Application.Exit()
                 Exit Sub
             End If
+            frmMailStyle.Dispose()
 
         Catch ex As Exception
 
@@ -637,6 +638,7 @@ Public Class SendMail
                     Exit Sub
 
                 Else
+                    frmMailPreview.Dispose()
                     Exit Sub
                 End If
 

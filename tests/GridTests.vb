@@ -3,10 +3,10 @@ Imports System.Reflection
 Public Class GridTests
 
     ''' <summary>
-    ''' Latin text: Mono's X11 clipboard keeps only Latin-1 in the plain-text format that the grid copies.
+    ''' Japanese addresses and names, which the grid's copy and paste must keep.
     ''' </summary>
     Private Shared Function ShowMainWithRows(ByVal Count As Integer) As MainForm
-        Dim Lines As IEnumerable(Of String) = Enumerable.Range(1, Count).Select(Function(i) String.Format("""{0}00-000{0}"",""Addr{0}"","""","""",""Name{0}"","""","""","""",""m{0}@example.com""", i))
+        Dim Lines As IEnumerable(Of String) = Enumerable.Range(1, Count).Select(Function(i) String.Format("""{0}00-000{0}"",""東京都{0}"","""","""",""山田{0}"","""","""","""",""m{0}@example.com""", i))
         File.WriteAllText(Path.Combine(Ui.NewBase(), WelratorConst.AtenaRecent), String.Join(vbCrLf, Lines) & vbCrLf, Encoding.GetEncoding(932))
         Return Ui.ShowMain(DialogResult.Yes)
     End Function
@@ -53,19 +53,19 @@ Public Class GridTests
                    Main.dgvMeisai.CurrentCell = Main.dgvMeisai.Item(1, 2)
                    Main.ToolStripMenuItem2.PerformClick()
                    Assert.Equal("1,2,3,4", Column(Main, 0))
-                   Assert.Equal("Addr1,Addr2,Addr1,Addr2", Column(Main, 2))
+                   Assert.Equal("東京都1,東京都2,東京都1,東京都2", Column(Main, 2))
                    Assert.Equal("m1@example.com,m2@example.com,m1@example.com,m2@example.com", Column(Main, 9))
 
                    SelectRows(Main, 1, 2)
                    Main.ToolStripMenuItem3.PerformClick()
                    Assert.Equal("1,2,3,4,5,6", Column(Main, 0))
-                   Assert.Equal("Addr1,,,Addr2,Addr1,Addr2", Column(Main, 2))
+                   Assert.Equal("東京都1,,,東京都2,東京都1,東京都2", Column(Main, 2))
 
                    SelectRows(Main, 0, 3)
                    Ui.Answer(DialogResult.OK)
                    Main.ToolStripMenuItem4.PerformClick()
                    Assert.Equal("1,2,3,4", Column(Main, 0))
-                   Assert.Equal(",,Addr1,Addr2", Column(Main, 2))
+                   Assert.Equal(",,東京都1,東京都2", Column(Main, 2))
 
                    ' What the grid shows is what is saved for the next start.
                    Main.Close()
@@ -82,13 +82,13 @@ Public Class GridTests
                    PressKey(Main, Keys.Control Or Keys.C)
                    Main.dgvMeisai.CurrentCell = Main.dgvMeisai.Item(3, 1)
                    PressKey(Main, Keys.Control Or Keys.V)
-                   Assert.Equal("Addr1", Main.dgvMeisai.Item(3, 1).Value)
+                   Assert.Equal("東京都1", Main.dgvMeisai.Item(3, 1).Value)
 
                    Main.dgvMeisai.CurrentCell = Main.dgvMeisai.Item(5, 0)
                    PressKey(Main, Keys.Control Or Keys.D)
                    Main.dgvMeisai.CurrentCell = Main.dgvMeisai.Item(9, 1)
                    PressKey(Main, Keys.Delete)
-                   Assert.Equal(",Name2", Column(Main, 5))
+                   Assert.Equal(",山田2", Column(Main, 5))
                    Assert.Equal("m1@example.com,", Column(Main, 9))
                    Assert.Equal(3, Main.dgvMeisai.RowCount)
                End Sub)

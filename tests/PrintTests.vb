@@ -5,10 +5,10 @@ Public Class PrintTests
     Private Shared ReadOnly PdfFolder As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
 
     ''' <summary>
-    ''' Shows the main window with three rows and answers the print window: print, then OK in the
-    ''' printer dialog. Returns the PDF that the stand-in printer wrote.
+    ''' Shows the main window with three rows and answers the print window: the preview first when
+    ''' asked, then print and OK in the printer dialog. Returns the PDF that the stand-in printer wrote.
     ''' </summary>
-    Private Shared Function PrintThreeRows(ByVal SelectRow As Integer, ByVal ParamArray StartAnswers() As DialogResult) As String
+    Private Shared Function PrintThreeRows(ByVal Preview As Boolean, ByVal SelectRow As Integer, ByVal ParamArray StartAnswers() As DialogResult) As String
         Dim Before As String() = Directory.GetFiles(PdfFolder, "*.pdf")
         Ui.Run(Sub()
                    File.WriteAllText(Path.Combine(Ui.NewBase(), WelratorConst.AtenaRecent),
@@ -20,7 +20,11 @@ Public Class PrintTests
                        Main.dgvMeisai.Rows(SelectRow).Selected = True
                    End If
                    Ui.Answer(StartAnswers)
-                   Ui.Answer(Sub(Dialog) DirectCast(Dialog, PrintPop).btnPrint.PerformClick())
+                   Ui.Answer(Sub(Dialog)
+                                 If Preview Then DirectCast(Dialog, PrintPop).btnPreview.PerformClick()
+                                 DirectCast(Dialog, PrintPop).btnPrint.PerformClick()
+                             End Sub)
+                   If Preview Then Ui.Answer(DialogResult.Cancel)
                    Ui.Answer(DialogResult.OK)
                    Main.btnPrint.PerformClick()
                End Sub)
@@ -59,8 +63,8 @@ Public Class PrintTests
     End Function
 
     <Fact>
-    Public Sub PrintPutsOneCrossedOutLabelPerRowOnAnA4Page()
-        Dim Pdf As String = PrintThreeRows(-1)
+    Public Sub PrintAfterPreviewPutsOneCrossedOutLabelPerRowOnAnA4Page()
+        Dim Pdf As String = PrintThreeRows(True, -1)
 
         Assert.Matches("Pages: +1\s[\s\S]*Page size: +595 x 841 pts \(A4\)", RunTool("pdfinfo", """" & Pdf & """"))
         ' 2 columns by 6 rows: a label is 297.6 by 140.3 points.
@@ -89,7 +93,7 @@ Public Class PrintTests
 
     <Fact>
     Public Sub SelectedRowsOnlyPrintsJustTheSelectedRow()
-        Dim Pdf As String = PrintThreeRows(1, DialogResult.Yes)
+        Dim Pdf As String = PrintThreeRows(False, 1, DialogResult.Yes)
 
         Assert.StartsWith("選択した行のみを印刷しますか？", Ui.Seen(1))
         Dim Text As String = RunTool("pdftotext", """" & Pdf & """ -")
