@@ -3,9 +3,9 @@ Imports System.ComponentModel
 ''' <summary>
 ''' The address grid of MainForm: a DataGridView, with the differences of Mono's from Windows made
 ''' good, since MainForm relies on them: Mono adds a table row as soon as the current cell moves
-''' into the new-row placeholder of a bound grid, raises no RowsAdded for the rows that binding
-''' and the bound table add (MainForm renumbers the No column there), and removes a bound row from
-''' the grid alone, leaving it in the table.
+''' into the new-row placeholder of a bound grid, but keeps no value typed there, raises no
+''' RowsAdded for the rows that binding and the bound table add (MainForm renumbers the No column
+''' there), and removes a bound row from the grid alone, leaving it in the table.
 ''' </summary>
 Public Class DataGridViewEx
     Inherits System.Windows.Forms.DataGridView
@@ -18,6 +18,20 @@ Public Class DataGridViewEx
 
     Protected Overrides Sub OnUserAddedRow(ByVal e As DataGridViewRowEventArgs)
     End Sub
+
+    ''' <summary>
+    ''' An edit begun in the placeholder (typing into it) goes to a new row of the bound table, the
+    ''' row that Windows adds at that point.
+    ''' </summary>
+    Public Overrides Function BeginEdit(ByVal selectAll As Boolean) As Boolean
+        If Pv_BindingList IsNot Nothing AndAlso Me.CurrentCell IsNot Nothing AndAlso Me.CurrentCell.RowIndex = Me.NewRowIndex AndAlso Not Me.CurrentCell.ReadOnly Then
+            Dim ColumnIndex As Integer = Me.CurrentCell.ColumnIndex
+            Dim Table As DataTable = DirectCast(Pv_BindingList, DataView).Table
+            Table.Rows.Add(Table.NewRow)
+            Me.CurrentCell = Me.Item(ColumnIndex, Me.NewRowIndex - 1)
+        End If
+        Return MyBase.BeginEdit(selectAll)
+    End Function
 
     Protected Overrides Sub OnDataSourceChanged(ByVal e As EventArgs)
         MyBase.OnDataSourceChanged(e)

@@ -74,6 +74,32 @@ Public Class GridTests
     End Sub
 
     <Fact>
+    Public Sub TypingIntoTheLastEmptyRowAddsANumberedRowAndPassingThroughAddsNone()
+        Ui.Run(Sub()
+                   Dim Main As MainForm = ShowMainWithRows(1)
+                   Dim Grid As DataGridView = Main.dgvMeisai
+                   Grid.CurrentCell = Grid.Item(2, 1)
+                   Grid.CurrentCell = Grid.Item(3, 0)
+                   Assert.Equal(2, Grid.RowCount)
+
+                   ' What typing does: the edit begins in the empty last row, then Tab and Enter commit.
+                   Grid.CurrentCell = Grid.Item(2, 1)
+                   Grid.BeginEdit(True)
+                   Grid.EditingControl.Text = "大阪府大阪市"
+                   Grid.CurrentCell = Grid.Item(3, 1)
+                   Grid.BeginEdit(True)
+                   Grid.EditingControl.Text = "梅田2-2"
+                   Grid.EndEdit()
+
+                   Assert.Equal(3, Grid.RowCount)
+                   Assert.Equal({"1", "2"}, Main.DataTable0.Rows.Cast(Of DataRow).Select(Function(Row) Convert.ToString(Row(0))).ToArray)
+                   Assert.Equal({"大阪府大阪市", "梅田2-2"}, Main.DataTable0.Rows(1).ItemArray.Skip(2).Take(2).Select(AddressOf Convert.ToString).ToArray)
+                   Main.Close()
+                   Assert.Equal(2, File.ReadAllLines(Path.Combine(WelratorFunc.GetBasePath(), WelratorConst.AtenaRecent)).Length)
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub CellKeysCopyPasteAndBlankCells()
         Ui.Run(Sub()
                    Dim Main As MainForm = ShowMainWithRows(2)
