@@ -187,7 +187,7 @@ Public Class MailSetting
                     Me.TextBox5.Enabled = False
                 End If
                 Me.TextBox4.Text = Sv_DtTbl.Rows(0).Item("Account").ToString          ' アカウント名
-                Me.TextBox5.Text = Sv_DtTbl.Rows(0).Item("Password").ToString         ' パスワード
+                Me.TextBox5.Text = WelratorFunc.UnprotectPassword(Sv_DtTbl.Rows(0).Item("Password").ToString)         ' パスワード
             End If
 
             ' Runs after either branch, so a new or blank file shows port "25".
@@ -302,7 +302,7 @@ Public Class MailSetting
 
                 If Me.ActiveControl.Name.Substring(0, 3) = "cmb" Then
                     CType(Me.ActiveControl, ComboBox).SelectAll()
-                Else
+                ElseIf TypeOf Me.ActiveControl Is TextBox Then
                     CType(Me.ActiveControl, TextBox).SelectAll()
                 End If
             End If
@@ -355,7 +355,7 @@ Public Class MailSetting
 
             ' データテーブルの設定
             Sv_DtTbl = Me.Pv_dtSet.Tables("Style_Sheet")
-            If Sv_DtTbl Is Nothing Then
+            If Sv_DtTbl.Rows.Count = 0 Then
                 Sv_Row = Sv_DtTbl.NewRow
                 Sv_Row.Item("MailServer") = Me.TextBox1.Text          ' 送信メールサーバー
                 Sv_Row.Item("PortNo") = Me.TextBox2.Text              ' 送信ポート番号
@@ -367,7 +367,7 @@ Public Class MailSetting
                     Sv_Row.Item("Attestation") = "False"
                 End If
                 Sv_Row.Item("Account") = Me.TextBox4.Text             ' アカウント名
-                Sv_Row.Item("Password") = Me.TextBox5.Text            ' パスワード
+                Sv_Row.Item("Password") = WelratorFunc.ProtectPassword(Me.TextBox5.Text)            ' パスワード
                 Sv_DtTbl.Rows.Add(Sv_Row)
             Else
                 ' Only row 0 is updated, matching the single row Shown displays.
@@ -382,7 +382,7 @@ Public Class MailSetting
                     Sv_DtTbl.Rows(0).Item("Attestation") = "False"
                 End If
                 Sv_DtTbl.Rows(0).Item("Account") = Me.TextBox4.Text             ' アカウント名
-                Sv_DtTbl.Rows(0).Item("Password") = Me.TextBox5.Text            ' パスワード
+                Sv_DtTbl.Rows(0).Item("Password") = WelratorFunc.ProtectPassword(Me.TextBox5.Text)            ' パスワード
             End If
 
             Sv_XMLPath = Me.Pv_FullPath + "\" + WelratorConst.MailStyleXml

@@ -33,6 +33,10 @@ Public Class MainForm
     ''' Set only by the constructor that takes ParamFile; MainForm_Load then exits at once.
     ''' </summary>
     Private Pv_RunFlg As Boolean = False
+    ''' <summary>
+    ''' Set when MainForm_Load has finished; only then does MainForm_FormClosing save the list.
+    ''' </summary>
+    Private Pv_LoadFlg As Boolean = False
 
 
     '動作条件の変数
@@ -225,6 +229,7 @@ Public Class MainForm
                 Me.dgvMeisai.ClearSelection()
 
             End If
+            Pv_LoadFlg = True
         Catch ex As Exception
             ' Any failure during start-up ends the program after the message.
             log.Error(ex.Message)
@@ -338,10 +343,12 @@ Public Class MainForm
 
     ''' <summary>
     ''' Saves the list for the next start: columns 1 to 9 of every data row, each field in double
-    ''' quotes, in code page 932. Failures are only logged and the form still closes.
+    ''' quotes (a quote inside doubled), in code page 932. Failures are only logged and the form
+    ''' still closes. Nothing is saved when the start did not finish.
     ''' </summary>
     Private Sub MainForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Dim FileN As String
+        If Not Pv_LoadFlg Then Exit Sub
         Try
             ' The old file is deleted before the new one is written. If writing fails, no recent
             ' file is left and the next start skips the prompt.
@@ -361,13 +368,13 @@ Public Class MainForm
                     Select Case cntCell
                         Case 1
                             '1列目
-                            sb.Append("""" + dgvMeisai.Rows(cntRow).Cells(cntCell).Value.ToString + """")
+                            sb.Append("""" + dgvMeisai.Rows(cntRow).Cells(cntCell).Value.ToString.Replace("""", """""") + """")
                         Case dgvMeisai.Columns.Count - 1
                             '終端
-                            sb.Append(",""" + dgvMeisai.Rows(cntRow).Cells(cntCell).Value.ToString + """" & vbCrLf)
+                            sb.Append(",""" + dgvMeisai.Rows(cntRow).Cells(cntCell).Value.ToString.Replace("""", """""") + """" & vbCrLf)
                         Case Else
                             '以降
-                            sb.Append(",""" + dgvMeisai.Rows(cntRow).Cells(cntCell).Value.ToString + """")
+                            sb.Append(",""" + dgvMeisai.Rows(cntRow).Cells(cntCell).Value.ToString.Replace("""", """""") + """")
                     End Select
                 Next
             Next
@@ -1140,7 +1147,7 @@ Public Class MainForm
 
                 selectMaxIndex += 1
 
-                If row.Index < selectMinIndex Or selectMinIndex = 0 Then
+                If row.Index < selectMinIndex Or selectMaxIndex = 1 Then
                     selectMinIndex = row.Index
                 End If
             Next row
@@ -1587,14 +1594,17 @@ Public Class MainForm
             parser.HasFieldsEnclosedInQuotes = True
             parser.TrimWhiteSpace = True
 
-            While Not parser.EndOfData
-                ' 行を読み込む
-                Dim Row As String() = parser.ReadFields()
-                line.Add(Row)
+            Try
+                While Not parser.EndOfData
+                    ' 行を読み込む
+                    Dim Row As String() = parser.ReadFields()
+                    line.Add(Row)
 
-            End While
-            ' 開放
-            parser.Close()
+                End While
+            Finally
+                ' 開放
+                parser.Close()
+            End Try
 
             'ファイル←→gridのマッピング
             '画面表示
@@ -1998,7 +2008,7 @@ Public Class MainForm
                 Exit Sub
             End If
 
-            If dgvMeisai.Rows.Count = 0 Then
+            If dgvMeisai.Rows.Count <= 1 Then
                 Dim msg As String
                 msg = "宛名の入力が１行もされていません。"
                 MessageBox.Show(msg, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -2041,11 +2051,11 @@ Public Class MainForm
 
             Dim ItemCount As Integer = necItemCount.ATENA_PART
             Dim iChk(necItemCount.ATENA_PART) As Integer
-            ' The default mapping writes grid column i to field i. Field 0 is never written, so
-            ' the No column is left out.
+            ' The default mapping writes grid column i to field i + 1, the No column first, as
+            ' GetGridSet reads the standard order back.
             If rtn.Length() = 0 Then
                 For i = 0 To ItemCount
-                    iChk(i) = i
+                    iChk(i) = i + 1
                 Next
 
             Else
@@ -2124,7 +2134,7 @@ Public Class MainForm
                 Next
 
                 For cS = 0 To dgvMeisai.Columns.Count - 1
-                    sourceData(iChk(cS)) = dgvMeisai.Rows(iWrt).Cells(cS).Value.ToString()
+                    sourceData(iChk(cS)) = dgvMeisai.Rows(iWrt).Cells(cS).Value.ToString().Replace("""", """""")
                 Next
 
                 'WriteStream
@@ -2176,7 +2186,7 @@ Public Class MainForm
         Try
             Pv_GridEventFlg = True
 
-            If dgvMeisai.Rows.Count = 0 Then
+            If dgvMeisai.Rows.Count <= 1 Then
                 Dim msg As String
                 msg = "宛名の入力が１行もされていません。"
                 MessageBox.Show(msg, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)

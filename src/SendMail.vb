@@ -477,7 +477,7 @@ Public Class SendMail
                 MailAddress = Dts_Setting.Rows(0).Item("MailAddress").ToString
                 Attestation = Dts_Setting.Rows(0).Item("Attestation").ToString
                 Account = Dts_Setting.Rows(0).Item("Account").ToString
-                Password = Dts_Setting.Rows(0).Item("Password").ToString
+                Password = WelratorFunc.UnprotectPassword(Dts_Setting.Rows(0).Item("Password").ToString)
 
 
                 '----------------------------------------------------
@@ -648,6 +648,7 @@ Public Class SendMail
             '  テンポラリテーブルからメール送信
             '****************************************************
 
+            Dim FailedAddress As String = ""   '送信できなかった宛先
             For i = 0 To dts_DataSet2.DataTable2.Rows.Count - 1
 
                 'MailMessage作成
@@ -693,28 +694,43 @@ Public Class SendMail
                 '****************************************************
                 If Attestation = "True" Then
                     SendMailClient.Credentials = New System.Net.NetworkCredential(Account, Password)
+                    'アカウント名とパスワードは暗号化した接続（STARTTLS）でのみ送る
+                    SendMailClient.EnableSsl = True
                 End If
 
                 '****************************************************
                 '  MailMessage設定
                 '****************************************************
-                '受信者を指定する
-                SendMailMessage.To.Add(New MailAddress(dts_DataSet2.DataTable2.Rows(i).Item("メールアドレス").ToString))
+                Try
+                    '受信者を指定する
+                    SendMailMessage.To.Add(New MailAddress(dts_DataSet2.DataTable2.Rows(i).Item("メールアドレス").ToString))
 
-                'MailMessage件名を設定する
-                SendMailMessage.Subject = EncodeMailHeader(dts_DataSet2.DataTable2.Rows(i).Item("件名").ToString, EncodingJis)
+                    'MailMessage件名を設定する
+                    SendMailMessage.Subject = EncodeMailHeader(dts_DataSet2.DataTable2.Rows(i).Item("件名").ToString, EncodingJis)
 
-                'MailMessage本文を設定する
-                SendMailMessage.Body = dts_DataSet2.DataTable2.Rows(i).Item("本文").ToString
+                    'MailMessage本文を設定する
+                    SendMailMessage.Body = dts_DataSet2.DataTable2.Rows(i).Item("本文").ToString
 
-                'メールの送信
-                SendMailClient.Send(SendMailMessage)
-                '後始末
-                SendMailMessage.Dispose()
+                    'メールの送信
+                    SendMailClient.Send(SendMailMessage)
+                Catch ex As Exception When TypeOf ex Is SmtpFailedRecipientException Or TypeOf ex Is FormatException
+                    '形式に誤りのある宛先・サーバーが受け付けない宛先は飛ばし、残りの宛先へ送信を続ける
+                    FailedAddress += vbCrLf & dts_DataSet2.DataTable2.Rows(i).Item("メールアドレス").ToString
+                Finally
+                    '後始末
+                    SendMailMessage.Dispose()
+                    SendMailClient.Dispose()
+                End Try
             Next
-            MessageBox.Show("メールを送信しました。", _
-               "　完了メッセージ", _
-                MessageBoxButtons.OK, MessageBoxIcon.Information)
+            If FailedAddress = "" Then
+                MessageBox.Show("メールを送信しました。", _
+                   "　完了メッセージ", _
+                    MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Else
+                MessageBox.Show("次の宛先には送信できませんでした。" & FailedAddress & vbCrLf & vbCrLf & "これ以外の宛先には送信しました。", _
+                   "エラー", _
+                    MessageBoxButtons.OK, MessageBoxIcon.Error)
+            End If
         Catch ex As IO.IOException
 
             Dim MsgNothingXml As String
@@ -887,9 +903,15 @@ Public Class SendMail
         '****************************************************
         '  テキストボックスからファイルに出力
         '****************************************************
-        Dim objSW As New StreamWriter(NewFullPath, False, System.Text.Encoding.GetEncoding("shift_jis"))
-        objSW.Write(txtMessage.Text)
-        objSW.Close()
+        Try
+            Dim objSW As New StreamWriter(NewFullPath, False, System.Text.Encoding.GetEncoding("shift_jis"))
+            objSW.Write(txtMessage.Text)
+            objSW.Close()
+        Catch ex As Exception
+            'エラーメッセージを表示して画面に戻る
+            MessageBox.Show(ex.Message, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
+        End Try
 
         '****************************************************
         '  カレントディレクトリを変更

@@ -203,11 +203,11 @@ Public Class SetupForm
                 End If
 
                 ' The cast assumes the focused control is a ComboBox when its name starts with
-                ' "cmb", and a TextBox otherwise.
+                ' "cmb"; a button or the check box has no text to select.
                 If Me.ActiveControl.Name.Substring(0, 3) = "cmb" Then
                     Dim tmpCombo As ComboBox = Me.ActiveControl
                     tmpCombo.SelectAll()
-                Else
+                ElseIf TypeOf Me.ActiveControl Is TextBox Then
                     Dim tmpText As TextBox = Me.ActiveControl
                     tmpText.SelectAll()
                 End If
@@ -1311,13 +1311,13 @@ Public Class SetupForm
                 tmpErr(i) = String.Empty
             Next
 
-            ' Every pair (i, j) with i < j is compared once. An empty entry never matches a filled
-            ' one, so blank boxes are never flagged. All boxes in a clash are marked, not just the
-            ' second.
+            ' Every pair (i, j) with i < j is compared once, by number, so "01" and "1" clash. An
+            ' empty entry never matches a filled one, so blank boxes are never flagged. All boxes
+            ' in a clash are marked, not just the second.
             For i As Integer = 0 To 8
                 For j As Integer = (i + 1) To 9
                     If tmpItem(i) <> String.Empty Then
-                        If tmpItem(i) = tmpItem(j) Then
+                        If Val(tmpItem(i)) = Val(tmpItem(j)) Then
                             flgErr = True
                             tmpErr(i) = "Err"
                             tmpErr(j) = "Err"

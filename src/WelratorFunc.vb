@@ -81,6 +81,28 @@ Public Class WelratorFunc
     End Function
 
     ''' <summary>
+    ''' The mail password as the mail settings file keeps it: encrypted for the current user
+    ''' (DPAPI), in Base64.
+    ''' </summary>
+    Public Shared Function ProtectPassword(ByVal Password As String) As String
+        Return Convert.ToBase64String(System.Security.Cryptography.ProtectedData.Protect(System.Text.Encoding.UTF8.GetBytes(Password), _
+                                      Nothing, System.Security.Cryptography.DataProtectionScope.CurrentUser))
+    End Function
+
+    ''' <summary>
+    ''' The mail password from the mail settings file. A file written before the password was
+    ''' encrypted holds it as plain text, which is returned as it is.
+    ''' </summary>
+    Public Shared Function UnprotectPassword(ByVal Stored As String) As String
+        Try
+            Return System.Text.Encoding.UTF8.GetString(System.Security.Cryptography.ProtectedData.Unprotect(Convert.FromBase64String(Stored), _
+                                           Nothing, System.Security.Cryptography.DataProtectionScope.CurrentUser))
+        Catch ex As Exception
+            Return Stored
+        End Try
+    End Function
+
+    ''' <summary>
     ''' 0 when the file is free to be written or does not exist yet, 1 when another process holds
     ''' it.
     ''' </summary>

@@ -68,6 +68,25 @@ Public Class CsvTests
     End Sub
 
     <Fact>
+    Public Sub StandardOrderExportReadsBackIntoTheSameColumns()
+        Ui.Run(Sub()
+                   File.WriteAllText(Path.Combine(Ui.NewBase(), WelratorConst.AtenaRecent), """100-0001"",""東京都"",""千代田""""1-1"""""","""",""山田太郎"","""","""","""",""taro@example.com""" & vbCrLf, Encoding.GetEncoding(932))
+                   Dim Main As MainForm = Ui.ShowMain(DialogResult.Yes)
+                   Dim Csv As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid.ToString("N") & ".csv")
+                   AnswerCsvForm(0, Csv, True)
+                   Ui.Answer(DialogResult.OK)
+                   Main.btnOutput.PerformClick()
+
+                   AnswerCsvForm(0, Csv, True)
+                   Ui.Answer(DialogResult.No)
+                   Main.btnInput.PerformClick()
+                   Assert.Equal(2, Main.dgvMeisai.RowCount)
+                   Assert.Equal("1|100-0001|東京都|千代田""1-1""||山田太郎||||taro@example.com", GridRow(Main, 0))
+                   Assert.Equal(5, Ui.Seen.Count)
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub CsvFormRefusesAnEmptyFileNameAndGoesBackWithoutImporting()
         Ui.Run(Sub()
                    Ui.NewBase()

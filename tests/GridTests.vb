@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 Public Class GridTests
 
     ''' <summary>
@@ -26,7 +24,7 @@ Public Class GridTests
     ''' A key pressed in the grid, as the grid raises it.
     ''' </summary>
     Private Shared Sub PressKey(ByVal Main As MainForm, ByVal Key As Keys)
-        GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Main.dgvMeisai, New Object() {New KeyEventArgs(Key)})
+        Ui.PressKey(Main.dgvMeisai, Key)
     End Sub
 
     <Fact>

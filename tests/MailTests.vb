@@ -148,34 +148,114 @@ Public Class MailTests
     End Sub
 
     <Fact>
+    Public Sub SendGoesOnPastAnAddressItCannotMailAndNamesIt()
+        Dim Before As String() = Directory.GetFiles(Maildir)
+        Ui.Run(Sub()
+                   Dim Main As MainForm = ShowMainWithMailRows(ThreeRows(0), """530-0001"",""大阪府大阪市"","""","""",""佐藤花子"","""","""","""",""hanako.example.com""", ThreeRows(2))
+                   AnswerSendMail("お知らせ", "本文", Sub(Mail)
+                                                   Ui.Answer(DialogResult.OK)
+                                                   Mail.btnSend.PerformClick()
+                                               End Sub)
+                   Main.btnMailsend.PerformClick()
+                   Assert.Equal("次の宛先には送信できませんでした。" & vbCrLf & "hanako.example.com" & vbCrLf & vbCrLf & "これ以外の宛先には送信しました。", Ui.Seen(2))
+               End Sub)
+        Assert.Equal({"ichiro@example.com", "taro@example.com"}, Received(Before).Select(Function(Message) Message(0)).ToArray)
+    End Sub
+
+    <Fact>
+    Public Sub SendWithAuthenticationNeedsAnEncryptedConnection()
+        Dim Before As String() = Directory.GetFiles(Maildir)
+        Ui.Run(Sub()
+                   Dim Main As MainForm = ShowMainWithMailRows(ThreeRows(0))
+                   Dim Settings As String = Path.Combine(WelratorFunc.GetBasePath(), WelratorConst.MailStyleXml)
+                   File.WriteAllText(Settings, File.ReadAllText(Settings).Replace("<Attestation>False</Attestation><Account /><Password />", "<Attestation>True</Attestation><Account>sender</Account><Password>secret</Password>"))
+                   AnswerSendMail("お知らせ", "本文", Sub(Mail)
+                                                   Ui.Answer(DialogResult.OK)
+                                                   Mail.btnSend.PerformClick()
+                                               End Sub)
+                   Main.btnMailsend.PerformClick()
+                   Assert.EndsWith("メールサーバー情報を確認してください 。", Ui.Seen(2))
+               End Sub)
+        Assert.Empty(Received(Before))
+    End Sub
+
+    ''' <summary>
+    ''' Opens the mail settings screen from the mail screen once for each of the steps, on a list of
+    ''' one row, and gives back the settings file.
+    ''' </summary>
+    Private Shared Function RunSettings(ByVal Base As String, ByVal ParamArray Steps() As Action(Of MailSetting)) As String
+        File.WriteAllText(Path.Combine(Base, WelratorConst.AtenaRecent), ThreeRows(0) & vbCrLf, Encoding.GetEncoding(932))
+        Dim Main As MainForm = Ui.ShowMain(DialogResult.Yes)
+        Ui.Answer(Sub(Dialog)
+                      For Each DoStep As Action(Of MailSetting) In Steps
+                          Ui.Answer(Sub(Setting) DoStep(DirectCast(Setting, MailSetting)))
+                          DirectCast(Dialog, SendMail).btnSetting.PerformClick()
+                          Ui.Idle()
+                      Next
+                      DirectCast(Dialog, SendMail).btnBack.PerformClick()
+                  End Sub)
+        Main.btnMailsend.PerformClick()
+        Return Path.Combine(Base, WelratorConst.MailStyleXml)
+    End Function
+
+    <Fact>
     Public Sub SettingsScreenSavesTheServer()
         Ui.Run(Sub()
-                   Dim Base As String = Ui.NewBase()
-                   File.WriteAllText(Path.Combine(Base, WelratorConst.AtenaRecent), ThreeRows(0) & vbCrLf, Encoding.GetEncoding(932))
-                   Dim Main As MainForm = Ui.ShowMain(DialogResult.Yes)
-                   Ui.Answer(Sub(Dialog)
-                                 Ui.Answer(Sub(Setting)
-                                               Dim Form As MailSetting = DirectCast(Setting, MailSetting)
-                                               Assert.Equal("25", Form.TextBox2.Text)
-                                               Form.TextBox1.Text = "127.0.0.1"
-                                               Form.TextBox2.Text = "8025"
-                                               Form.TextBox3.Text = "sender@example.com"
-                                               Ui.Answer(DialogResult.OK)
-                                               Form.Button1.PerformClick()
-                                               Assert.Equal(0, Form.RetCd)
-                                           End Sub)
-                                 DirectCast(Dialog, SendMail).btnSetting.PerformClick()
-                                 Ui.Idle()
-                                 DirectCast(Dialog, SendMail).btnBack.PerformClick()
-                             End Sub)
-                   Main.btnMailsend.PerformClick()
+                   Dim Settings As String = RunSettings(Ui.NewBase(), Sub(Form)
+                                                                          Assert.Equal("25", Form.TextBox2.Text)
+                                                                          Form.TextBox1.Text = "127.0.0.1"
+                                                                          Form.TextBox2.Text = "8025"
+                                                                          Form.TextBox3.Text = "sender@example.com"
+                                                                          Ui.Answer(DialogResult.OK)
+                                                                          Form.Button1.PerformClick()
+                                                                          Assert.Equal(0, Form.RetCd)
+                                                                      End Sub)
 
                    Assert.Equal("メールサーバー情報を更新しました。", Ui.Seen(3))
                    Dim Saved As New DataSet
-                   Saved.ReadXml(Path.Combine(Base, WelratorConst.MailStyleXml))
+                   Saved.ReadXml(Settings)
                    Dim Row As DataRow = Saved.Tables("Style_Sheet").Rows(0)
                    Assert.Equal(New String() {"127.0.0.1", "8025", "sender@example.com", "False"},
                                 {Row("MailServer").ToString, Row("PortNo").ToString, Row("MailAddress").ToString, Row("Attestation").ToString})
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub SettingsScreenFillsAnEmptySettingsFileAndKeepsThePasswordUnreadable()
+        Ui.Run(Sub()
+                   Dim Base As String = Ui.NewBase()
+                   Dim Empty As New DataSet("Style_Book")
+                   Empty.Tables.Add("Style_Sheet")
+                   For Each Name As String In {"MailServer", "PortNo", "MailAddress", "Attestation", "Account", "Password"}
+                       Empty.Tables(0).Columns.Add(Name)
+                   Next
+                   Empty.WriteXml(Path.Combine(Base, WelratorConst.MailStyleXml), XmlWriteMode.WriteSchema)
+                   Dim Shown As New List(Of String)
+                   Dim Settings As String = RunSettings(Base, Sub(Form)
+                                                                  Form.TextBox1.Text = "127.0.0.1"
+                                                                  Form.TextBox3.Text = "sender@example.com"
+                                                                  Form.CheckBox1.Checked = True
+                                                                  Form.TextBox4.Text = "sender"
+                                                                  Form.TextBox5.Text = "秘密pass"
+                                                                  ' Enter on the last button moves on to the check box.
+                                                                  Form.ActiveControl = Form.Button2
+                                                                  Ui.PressKey(Form, Keys.Enter)
+                                                                  Assert.Same(Form.CheckBox1, Form.ActiveControl)
+                                                                  Ui.Answer(DialogResult.OK)
+                                                                  Form.Button1.PerformClick()
+                                                              End Sub,
+                                                        Sub(Form)
+                                                            Shown.AddRange({Form.TextBox4.Text, Form.TextBox5.Text})
+                                                            Form.Button0.PerformClick()
+                                                        End Sub)
+
+                   Assert.Equal("メールサーバー情報を更新しました。", Ui.Seen(3))
+                   Assert.Equal({"sender", "秘密pass"}, Shown)
+                   Dim Saved As New DataSet
+                   Saved.ReadXml(Settings)
+                   Dim Row As DataRow = Saved.Tables("Style_Sheet").Rows(0)
+                   Assert.Equal(New String() {"127.0.0.1", "25", "True", "sender"}, {Row("MailServer").ToString, Row("PortNo").ToString, Row("Attestation").ToString, Row("Account").ToString})
+                   Assert.DoesNotContain("秘密pass", File.ReadAllText(Settings))
                End Sub)
     End Sub
 

@@ -65,6 +65,11 @@ Public Class SetupTests
         Ui.Run(Sub()
                    RunSetup(Sub(Setup)
                                 EditStyle(Setup, "※新規に追加する")
+                                ' Enter on a button moves on to the next button.
+                                Setup.ActiveControl = Setup.btnCansel
+                                Ui.PressKey(Setup, Keys.Enter)
+                                Assert.IsAssignableFrom(Of ButtonBase)(Setup.ActiveControl)
+                                Assert.NotSame(Setup.btnCansel, Setup.ActiveControl)
                                 Setup.txtStyleName.Text = "番号なし（郵便番号から）"
                                 Setup.txtItem1.Text = "1"
                                 Setup.btnRegist.PerformClick()

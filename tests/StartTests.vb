@@ -38,13 +38,30 @@ Public Class StartTests
                    WriteRecent(Base, """100-0001"",""東京都"","""","""",""山田太郎"","""","""","""",""""")
                    Dim Main As MainForm = Ui.ShowMain(DialogResult.Yes)
                    Main.dgvMeisai.Item(2, 0).Value = "東京都千代田区"
+                   Main.dgvMeisai.Item(8, 0).Value = "「至急」は""至急"""
                    Ui.Answer(DialogResult.OK)
                    Main.btnQuit.PerformClick()
 
                    Assert.StartsWith("簡単ラベル印刷『宛名くんPlus』を終了します。", Ui.Seen.Last)
                    Assert.False(Main.Visible)
-                   Assert.Equal("""100-0001"",""東京都千代田区"","""","""",""山田太郎"","""","""","""",""""" & vbCrLf,
+                   Assert.Equal("""100-0001"",""東京都千代田区"","""","""",""山田太郎"","""","""",""「至急」は""""至急"""""",""""" & vbCrLf,
                                 File.ReadAllText(Path.Combine(Base, WelratorConst.AtenaRecent), Encoding.GetEncoding(932)))
+
+                   Main = Ui.ShowMain(DialogResult.Yes)
+                   Assert.Equal("「至急」は""至急""", Main.dgvMeisai.Item(8, 0).Value)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AStartThatFailsLeavesTheRecentFileAsItWas()
+        Ui.Run(Sub()
+                   Dim Base As String = Ui.NewBase()
+                   Dim Broken As String = """100-0001"",""東京都""千代田区"""
+                   WriteRecent(Base, Broken)
+                   Ui.ShowMain(DialogResult.Yes, DialogResult.OK)
+
+                   Assert.StartsWith("自動保存ファイル処理びてエラーが検出されました。", Ui.Seen.Last)
+                   Assert.Equal(Broken & vbCrLf, File.ReadAllText(Path.Combine(Base, WelratorConst.AtenaRecent), Encoding.GetEncoding(932)))
                End Sub)
     End Sub
 

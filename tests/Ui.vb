@@ -43,6 +43,13 @@ Public Class Ui
     End Sub
 
     ''' <summary>
+    ''' A key pressed in the control, as the control raises it.
+    ''' </summary>
+    Public Shared Sub PressKey(ByVal Target As Control, ByVal Key As Keys)
+        GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Target, New Object() {New KeyEventArgs(Key)})
+    End Sub
+
+    ''' <summary>
     ''' A new empty application-data folder (so a new base path) and the Desktop folder that
     ''' SendMail changes to.
     ''' </summary>
