@@ -20,13 +20,6 @@ Public Class GridTests
         Next
     End Sub
 
-    ''' <summary>
-    ''' A key pressed in the grid, as the grid raises it.
-    ''' </summary>
-    Private Shared Sub PressKey(ByVal Main As MainForm, ByVal Key As Keys)
-        Ui.PressKey(Main.dgvMeisai, Key)
-    End Sub
-
     <Fact>
     Public Sub ClearEmptiesTheGridAfterYesOnly()
         Ui.Run(Sub()
@@ -103,15 +96,15 @@ Public Class GridTests
                    Dim Main As MainForm = ShowMainWithRows(2)
                    Main.dgvMeisai.ClearSelection()
                    Main.dgvMeisai.CurrentCell = Main.dgvMeisai.Item(2, 0)
-                   PressKey(Main, Keys.Control Or Keys.C)
+                   Ui.PressKey(Main.dgvMeisai, Keys.Control Or Keys.C)
                    Main.dgvMeisai.CurrentCell = Main.dgvMeisai.Item(3, 1)
-                   PressKey(Main, Keys.Control Or Keys.V)
+                   Ui.PressKey(Main.dgvMeisai, Keys.Control Or Keys.V)
                    Assert.Equal("東京都1", Main.dgvMeisai.Item(3, 1).Value)
 
                    Main.dgvMeisai.CurrentCell = Main.dgvMeisai.Item(5, 0)
-                   PressKey(Main, Keys.Control Or Keys.D)
+                   Ui.PressKey(Main.dgvMeisai, Keys.Control Or Keys.D)
                    Main.dgvMeisai.CurrentCell = Main.dgvMeisai.Item(9, 1)
-                   PressKey(Main, Keys.Delete)
+                   Ui.PressKey(Main.dgvMeisai, Keys.Delete)
                    Assert.Equal(",山田2", Column(Main, 5))
                    Assert.Equal("m1@example.com,", Column(Main, 9))
                    Assert.Equal(3, Main.dgvMeisai.RowCount)
