@@ -1828,25 +1828,25 @@ Public Class MainForm
             ' Excel is late-bound through CreateObject, so it must be installed. Each COM object
             ' below is released innermost first in its own Finally, so no Excel process is left
             ' running.
-            Dim XDRAppAdd As Object = _
+            Dim xlApp As Object = _
                 CreateObject("Excel.Application")
-            Dim XDRBook As Object
-            Dim XDRSheets As Object
-            Dim XDRSheetName As Object
+            Dim xlBooks As Object
+            Dim xlBook As Object
+            Dim xlSheetName As Object
 
             Try
-                XDRBook = XDRAppAdd.Workbooks
+                xlBooks = xlApp.Workbooks
                 Try
-                    XDRSheets = XDRBook.Open(Pv_SelectFile)
+                    xlBook = xlBooks.Open(Pv_SelectFile)
 
                     '入力ファイルの一つ目のシート名
-                    XDRSheetName = XDRSheets.Sheets.Item(1).Name
+                    xlSheetName = xlBook.Sheets.Item(1).Name
 
                     Try
-                        Dim sheetCount As Integer = XDRSheets.Worksheets.Count
+                        Dim sheetCount As Integer = xlBook.Worksheets.Count
                         If sheetCount > 1 Then
                             Dim msg As String
-                            msg = "複数のシートが存在しますが、一つ目の「" & XDRSheetName & "」を選択します。" + vbCrLf + vbCrLf _
+                            msg = "複数のシートが存在しますが、一つ目の「" & xlSheetName & "」を選択します。" + vbCrLf + vbCrLf _
                                 + "続行する［はい］、中断する［いいえ］"
 
                             Dim rst As DialogResult = MessageBox.Show(msg, "確認", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
@@ -1856,7 +1856,7 @@ Public Class MainForm
 
                         End If
 
-                        WS = XDRSheets.Worksheets(XDRSheetName)
+                        WS = xlBook.Worksheets(xlSheetName)
 
                         Try
                             i = 0
@@ -1927,36 +1927,36 @@ Public Class MainForm
                         End Try
 
                     Finally
-                        If Not XDRSheets Is Nothing Then
+                        If Not xlBook Is Nothing Then
                             Try
-                                XDRSheets.Close()
+                                xlBook.Close()
                             Finally
-                                If System.Runtime.InteropServices.Marshal.IsComObject(XDRSheets) Then System.Runtime.InteropServices.Marshal. _
-                                    ReleaseComObject(XDRSheets)
-                                XDRSheets = Nothing
+                                If System.Runtime.InteropServices.Marshal.IsComObject(xlBook) Then System.Runtime.InteropServices.Marshal. _
+                                    ReleaseComObject(xlBook)
+                                xlBook = Nothing
 
                             End Try
                         End If
                     End Try
 
                 Finally
-                    If Not XDRBook Is Nothing Then
-                        If System.Runtime.InteropServices.Marshal.IsComObject(XDRBook) Then System.Runtime.InteropServices.Marshal. _
-                            ReleaseComObject(XDRBook)
-                        XDRBook = Nothing
+                    If Not xlBooks Is Nothing Then
+                        If System.Runtime.InteropServices.Marshal.IsComObject(xlBooks) Then System.Runtime.InteropServices.Marshal. _
+                            ReleaseComObject(xlBooks)
+                        xlBooks = Nothing
                     End If
                 End Try
 
             Finally
-                If Not XDRAppAdd Is Nothing Then
+                If Not xlApp Is Nothing Then
                     Try
                         ' DisplayAlerts is turned off so Quit cannot stop on a save prompt.
-                        XDRAppAdd.DisplayAlerts = False
-                        XDRAppAdd.Quit()
+                        xlApp.DisplayAlerts = False
+                        xlApp.Quit()
                     Finally
-                        If System.Runtime.InteropServices.Marshal.IsComObject(XDRAppAdd) Then System.Runtime.InteropServices.Marshal. _
-                            ReleaseComObject(XDRAppAdd)
-                        XDRAppAdd = Nothing
+                        If System.Runtime.InteropServices.Marshal.IsComObject(xlApp) Then System.Runtime.InteropServices.Marshal. _
+                            ReleaseComObject(xlApp)
+                        xlApp = Nothing
                     End Try
                 End If
             End Try
@@ -2201,22 +2201,22 @@ Public Class MainForm
             ' overwrites an existing file.
             FileCopy(Pv_FullPath & "\" & WelratorConst.AddressBook, filename)
 
-            Dim XDRAppAdd As Object = _
+            Dim xlApp As Object = _
                 CreateObject("Excel.Application")
-            Dim XDRBook As Object
-            Dim XDRSheets As Object
-            Dim XDRSheet As Object
+            Dim xlBooks As Object
+            Dim xlBook As Object
+            Dim xlSheet As Object
 
             Try
-                XDRBook = XDRAppAdd.Workbooks
+                xlBooks = xlApp.Workbooks
                 Try
-                    XDRSheets = XDRBook.Open(filename)
+                    xlBook = xlBooks.Open(filename)
 
                     Try
                         ' Events stay off while rows are inserted and filled, so workbook event
                         ' code does not run for each cell.
-                        XDRAppAdd.EnableEvents = False
-                        XDRSheet = XDRSheets.Worksheets(WelratorConst.ExcelSheet.L_SHEET01)
+                        xlApp.EnableEvents = False
+                        xlSheet = xlBook.Worksheets(WelratorConst.ExcelSheet.L_SHEET01)
 
                         Try
                             gya = WelratorConst.ExcelSheet.L_S01_MEISAIP
@@ -2227,34 +2227,34 @@ Public Class MainForm
                             ' p, row 1 on p + 1, and so on, always above the moving template row.
                             For i = 0 To dgvMeisai.RowCount - 2
                                 '行コピー
-                                XDRSheet.Range(CStr(i + gya) & ":" & CStr(i + gya)).Copy
-                                XDRSheet.Range(CStr(i + gya) & ":" & CStr(i + gya)).Insert()
+                                xlSheet.Range(CStr(i + gya) & ":" & CStr(i + gya)).Copy
+                                xlSheet.Range(CStr(i + gya) & ":" & CStr(i + gya)).Insert()
 
-                                XDRSheet.Range(WelratorConst.ExcelSheet.L_S01_NO + CStr(i + gya)).Value = dgvMeisai.Item(0, i).Value.ToString
+                                xlSheet.Range(WelratorConst.ExcelSheet.L_S01_NO + CStr(i + gya)).Value = dgvMeisai.Item(0, i).Value.ToString
                                 ' The leading apostrophe makes Excel store the value as text, so
                                 ' postal codes and other digit strings keep leading zeros and are
                                 ' not turned into numbers or dates.
-                                XDRSheet.Range(WelratorConst.ExcelSheet.L_S01_YUBIN + CStr(i + gya)).Value = "'" & dgvMeisai.Item(1, i).Value.ToString
-                                XDRSheet.Range(WelratorConst.ExcelSheet.L_S01_ADDR1 + CStr(i + gya)).Value = "'" & dgvMeisai.Item(2, i).Value.ToString
-                                XDRSheet.Range(WelratorConst.ExcelSheet.L_S01_ADDR2 + CStr(i + gya)).Value = "'" & dgvMeisai.Item(3, i).Value.ToString
-                                XDRSheet.Range(WelratorConst.ExcelSheet.L_S01_ADDR3 + CStr(i + gya)).Value = "'" & dgvMeisai.Item(4, i).Value.ToString
-                                XDRSheet.Range(WelratorConst.ExcelSheet.L_S01_ATENA1 + CStr(i + gya)).Value = "'" & dgvMeisai.Item(5, i).Value.ToString
-                                XDRSheet.Range(WelratorConst.ExcelSheet.L_S01_ATENA2 + CStr(i + gya)).Value = "'" & dgvMeisai.Item(6, i).Value.ToString
-                                XDRSheet.Range(WelratorConst.ExcelSheet.L_S01_ATENA3 + CStr(i + gya)).Value = "'" & dgvMeisai.Item(7, i).Value.ToString
-                                XDRSheet.Range(WelratorConst.ExcelSheet.L_S01_BIKOU + CStr(i + gya)).Value = "'" & dgvMeisai.Item(8, i).Value.ToString
-                                XDRSheet.Range(WelratorConst.ExcelSheet.L_S01_MAIL + CStr(i + gya)).Value = "'" & dgvMeisai.Item(9, i).Value.ToString
+                                xlSheet.Range(WelratorConst.ExcelSheet.L_S01_YUBIN + CStr(i + gya)).Value = "'" & dgvMeisai.Item(1, i).Value.ToString
+                                xlSheet.Range(WelratorConst.ExcelSheet.L_S01_ADDR1 + CStr(i + gya)).Value = "'" & dgvMeisai.Item(2, i).Value.ToString
+                                xlSheet.Range(WelratorConst.ExcelSheet.L_S01_ADDR2 + CStr(i + gya)).Value = "'" & dgvMeisai.Item(3, i).Value.ToString
+                                xlSheet.Range(WelratorConst.ExcelSheet.L_S01_ADDR3 + CStr(i + gya)).Value = "'" & dgvMeisai.Item(4, i).Value.ToString
+                                xlSheet.Range(WelratorConst.ExcelSheet.L_S01_ATENA1 + CStr(i + gya)).Value = "'" & dgvMeisai.Item(5, i).Value.ToString
+                                xlSheet.Range(WelratorConst.ExcelSheet.L_S01_ATENA2 + CStr(i + gya)).Value = "'" & dgvMeisai.Item(6, i).Value.ToString
+                                xlSheet.Range(WelratorConst.ExcelSheet.L_S01_ATENA3 + CStr(i + gya)).Value = "'" & dgvMeisai.Item(7, i).Value.ToString
+                                xlSheet.Range(WelratorConst.ExcelSheet.L_S01_BIKOU + CStr(i + gya)).Value = "'" & dgvMeisai.Item(8, i).Value.ToString
+                                xlSheet.Range(WelratorConst.ExcelSheet.L_S01_MAIL + CStr(i + gya)).Value = "'" & dgvMeisai.Item(9, i).Value.ToString
 
                             Next
 
                             ' The page header is stamped with today's date in yyyy/MM/dd.
-                            XDRSheet.PageSetup.RightHeader = Date.Today.ToString("yyyy/MM/dd") & "　作成"
+                            xlSheet.PageSetup.RightHeader = Date.Today.ToString("yyyy/MM/dd") & "　作成"
 
-                            XDRAppAdd.EnableEvents = True
+                            xlApp.EnableEvents = True
 
                             ' With alerts off, SaveAs overwrites the copied file without asking.
-                            XDRAppAdd.DisplayAlerts = False
-                            XDRSheets.SaveAs(filename)
-                            XDRAppAdd.Visible = True
+                            xlApp.DisplayAlerts = False
+                            xlBook.SaveAs(filename)
+                            xlApp.Visible = True
                             ' openflg marks that Excel has been handed to the user. Once it is
                             ' True, the Finally blocks below close nothing and quit nothing, and
                             ' only the sheet reference is released. Any failure before this point
@@ -2264,10 +2264,10 @@ Public Class MainForm
 
                         Finally
 
-                            If Not XDRSheet Is Nothing Then
-                                If System.Runtime.InteropServices.Marshal.IsComObject(XDRSheet) Then System.Runtime.InteropServices.Marshal. _
-                                    ReleaseComObject(XDRSheet)
-                                XDRSheet = Nothing
+                            If Not xlSheet Is Nothing Then
+                                If System.Runtime.InteropServices.Marshal.IsComObject(xlSheet) Then System.Runtime.InteropServices.Marshal. _
+                                    ReleaseComObject(xlSheet)
+                                xlSheet = Nothing
 
                             End If
                         End Try
@@ -2275,34 +2275,34 @@ Public Class MainForm
                         ' Skipped on success so the saved workbook stays open in the visible
                         ' Excel.
                         If openflg = False Then
-                            If Not XDRSheets Is Nothing Then
+                            If Not xlBook Is Nothing Then
                                 Try
-                                    XDRSheets.Close()
+                                    xlBook.Close()
                                 Finally
-                                    If System.Runtime.InteropServices.Marshal.IsComObject(XDRSheets) Then System.Runtime.InteropServices.Marshal. _
-                                        ReleaseComObject(XDRSheets)
-                                    XDRSheets = Nothing
+                                    If System.Runtime.InteropServices.Marshal.IsComObject(xlBook) Then System.Runtime.InteropServices.Marshal. _
+                                        ReleaseComObject(xlBook)
+                                    xlBook = Nothing
                                 End Try
                             End If
                         End If
                     End Try
                 Finally
                     If openflg = False Then
-                        If Not XDRBook Is Nothing Then
-                            If System.Runtime.InteropServices.Marshal.IsComObject(XDRBook) Then System.Runtime.InteropServices.Marshal. _
-                                ReleaseComObject(XDRBook)
-                            XDRBook = Nothing
+                        If Not xlBooks Is Nothing Then
+                            If System.Runtime.InteropServices.Marshal.IsComObject(xlBooks) Then System.Runtime.InteropServices.Marshal. _
+                                ReleaseComObject(xlBooks)
+                            xlBooks = Nothing
                         End If
                     End If
                 End Try
             Finally
                 If openflg = False Then
-                    If Not XDRAppAdd Is Nothing Then
+                    If Not xlApp Is Nothing Then
                         Try
-                            XDRAppAdd.Quit()
+                            xlApp.Quit()
                         Finally
-                            If System.Runtime.InteropServices.Marshal.IsComObject(XDRAppAdd) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(XDRAppAdd)
-                            XDRAppAdd = Nothing
+                            If System.Runtime.InteropServices.Marshal.IsComObject(xlApp) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(xlApp)
+                            xlApp = Nothing
 
                         End Try
                     End If
