@@ -755,9 +755,9 @@ Public Class MainForm
 
             If dgvMeisai.Rows.GetRowCount(DataGridViewElementStates.Selected) > 0 Then
 
-                Dim mg As String = "選択した行のみを印刷しますか？" + vbCrLf + vbCrLf + "　　選択行のみ［はい］、すべて対象［いいえ］"
-                Dim rsr As DialogResult = MessageBox.Show(mg, "確認", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
-                If rsr = DialogResult.Yes Then
+                Dim msg As String = "選択した行のみを印刷しますか？" + vbCrLf + vbCrLf + "　　選択行のみ［はい］、すべて対象［いいえ］"
+                Dim rst As DialogResult = MessageBox.Show(msg, "確認", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+                If rst = DialogResult.Yes Then
                     flg = True
                 Else
                     flg = False
@@ -1518,15 +1518,15 @@ Public Class MainForm
             End If
 
 
-            Dim MaxItemIna As Integer
-            MaxItemIna = necItemCount.ATENA_PART
+            Dim MaxItemNo As Integer
+            MaxItemNo = necItemCount.ATENA_PART
 
-            ' MaxItemIna is the highest position in use, never below ATENA_PART. For example, if a
+            ' MaxItemNo is the highest position in use, never below ATENA_PART. For example, if a
             ' style reads up to field 12, CSV lines with fewer than 12 fields trigger the
             ' short-line prompt.
             For i = 0 To necItemCount.ATENA_PART
-                If iChk(i) > MaxItemIna Then
-                    MaxItemIna = iChk(i)
+                If iChk(i) > MaxItemNo Then
+                    MaxItemNo = iChk(i)
                 End If
             Next
 
@@ -1548,10 +1548,10 @@ Public Class MainForm
 
             ' .xls and .xlsx both go through Excel automation; only .csv is read directly.
             If inExt = ".xls" Or inExt = ".xlsx" Then
-                Me.xlsGridSet(iChk, MaxItemIna, AddFlg)
+                Me.xlsGridSet(iChk, MaxItemNo, AddFlg)
 
             ElseIf inExt = ".csv" Then
-                Me.CsvGridSet(iChk, MaxItemIna, AddFlg)
+                Me.CsvGridSet(iChk, MaxItemNo, AddFlg)
 
             Else
                 Dim msg As String
@@ -1764,7 +1764,7 @@ Public Class MainForm
             Dim cS As Integer = 0
             Pv_GridEventFlg = True
 
-            Dim strSql As String
+            Dim errMsg As String
             Dim errStr As String
 
             Dim C As Integer
@@ -1774,11 +1774,11 @@ Public Class MainForm
                 ' Positions over 250 are rejected before the grid or Excel is touched, so the
                 ' current list stays as it is.
                 If cItemNo(i) > 250 Then
-                    strSql = "規定値を超えるカラム位置の指定がありました。「" & cItemNo(i) & "」"
-                    strSql = strSql + vbCrLf + vbNewLine _
+                    errMsg = "規定値を超えるカラム位置の指定がありました。「" & cItemNo(i) & "」"
+                    errMsg = errMsg + vbCrLf + vbNewLine _
                     + "設定ファイルを見直してください。"
 
-                    MessageBox.Show(strSql, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    MessageBox.Show(errMsg, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Exit Sub
                 End If
             Next
