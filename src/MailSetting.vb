@@ -254,7 +254,7 @@ Public Class MailSetting
     '''  引数：sender - オブジェクト
     '''        e      - イベントパラメータ
     '''</summary>
-    Private Sub SetupForm_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub MailSetting_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         Try
             Dim Sv_AcCtl As Control                                     ' コントロール
 

@@ -242,21 +242,21 @@ Public Class SendMail
         Catch ex As IO.IOException
 
             '*****************************************************************
-            '  インストールファイル更新チェック時にエラーが発生した場合
+            '  保存ファイル出力時にエラーが発生した場合
             '*****************************************************************
             If Err.Number = 55 Or Err.Number = 57 Then
 
                 'エラーメッセージを表示する
-                Dim Pv_MsgErrorDeleteCopy As String
-                Pv_MsgErrorDeleteCopy = "保存ファイルが、別プロセスで使用中です。" & vbCrLf & vbCrLf & "終了してから再度やり直してください。"
-                MessageBox.Show(Pv_MsgErrorDeleteCopy, "エラー", _
+                Dim MsgSaveError As String
+                MsgSaveError = "保存ファイルが、別プロセスで使用中です。" & vbCrLf & vbCrLf & "終了してから再度やり直してください。"
+                MessageBox.Show(MsgSaveError, "エラー", _
                                 MessageBoxButtons.OK, MessageBoxIcon.Error)
             Else
 
                 'エラーメッセージを表示する
-                Dim Pv_MsgErrorDeleteCopy As String
-                Pv_MsgErrorDeleteCopy = "保存ファイル確認時にエラーが発生しました。" & vbCrLf & "Err.Number:" & Err.Number & vbCrLf & vbCrLf & "操作を再度やり直してください。"
-                MessageBox.Show(Pv_MsgErrorDeleteCopy, "エラー", _
+                Dim MsgSaveError As String
+                MsgSaveError = "保存ファイル確認時にエラーが発生しました。" & vbCrLf & "Err.Number:" & Err.Number & vbCrLf & vbCrLf & "操作を再度やり直してください。"
+                MessageBox.Show(MsgSaveError, "エラー", _
                                 MessageBoxButtons.OK, MessageBoxIcon.Error)
 
                 'メニューへ制御NG
@@ -290,7 +290,7 @@ Public Class SendMail
     Private Sub btnSetting_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSetting.Click
 
         Try
-            'メール設定試行録フォームの実行
+            'メール設定フォームの実行
             Dim frmMailStyle As New MailSetting
 
             frmMailStyle.ShowDialog()
@@ -551,7 +551,7 @@ Public Class SendMail
             Dim dtrow_DataTable2 As DataSet2.DataTable2Row  'テンポラリテーブル行
             Dim AddConv As String
             Dim RcdPos As Integer
-            Dim FackAck As Boolean
+            Dim BlankAddressFlg As Boolean
 
             '****************************************************
             '  テンポラリテーブルを以下の方針で作成
@@ -563,7 +563,7 @@ Public Class SendMail
             '   　　　                      無視したフラグを保持
             '    それ以外          ：後で追加処理
             '****************************************************
-            FackAck = False
+            BlankAddressFlg = False
             ' The whole recipient table is built before anything is sent, so declining the
             ' blank-address prompt below sends nothing.
             For k = 0 To dts_DataSet1.DataTable1.Rows.Count - 1
@@ -605,12 +605,12 @@ Public Class SendMail
                     dtrow_DataTable2.EndEdit()
                     dts_DataSet2.DataTable2.Rows.Add(dtrow_DataTable2)
                 Else
-                    FackAck = True
+                    BlankAddressFlg = True
 
                 End If
             Next k
             '宛先未記入でパスされた場合
-            If FackAck = True Then
+            If BlankAddressFlg = True Then
                 ' Preview also asks this before it opens, because the blank-address rows are
                 ' already excluded from the table it receives.
                 If MessageBox.Show("メールアドレスが設定されていない宛先がありますが、" & vbCrLf & "送信対象外としてよろしいですか？", "確認", _
@@ -736,7 +736,7 @@ Public Class SendMail
             Dim MsgNothingXml As String
 
             '*****************************************************************
-            '  インストールファイル更新チェック時にエラーが発生した場合
+            '  メールサーバー設定ファイル読込時にエラーが発生した場合
             '*****************************************************************
             If Err.Number = 55 Or Err.Number = 57 Then
 
