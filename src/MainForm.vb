@@ -70,7 +70,6 @@ Public Class MainForm
 
     Private Sub MainForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        Const methodName As String = "MainForm_Load"
 
         Dim exFuncName As String = String.Empty
 
@@ -166,14 +165,10 @@ Public Class MainForm
 
                 'ファイル←→gridのマッピング
                 '画面表示
-                Dim DsGridset As DataSet = New DataSet
-                DsGridset = DataSet0
-                Dim DtGridSet As DataTable = DataSet0.Tables(0)
-                ' The table inside DataSet0 is not changed here, because DtGridSet is replaced by
-                ' a fresh table that the grid is bound to below. The column names must match the
-                ' DataPropertyName of the grid columns, since AutoGenerateColumns is False; a
-                ' column with a mismatched name shows blank.
-                DtGridSet = New DataTable
+                ' The grid is bound to this fresh table below; the table inside DataSet0 is not
+                ' changed. The column names must match the DataPropertyName of the grid columns,
+                ' since AutoGenerateColumns is False; a column with a mismatched name shows blank.
+                Dim DtGridSet As DataTable = New DataTable
 
                 DtGridSet.Columns.Add("番号", GetType(String))
                 DtGridSet.Columns.Add("郵便番号", GetType(String))
@@ -399,7 +394,6 @@ Public Class MainForm
     End Sub
 
     Private Sub btnSetup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSetup.Click
-        Const methodName As String = "btnSetup_Click"
 
         Try
             ' zzzz-zzzz-zzzzz is the code InitializeForm falls back to for the free edition; the
@@ -1608,10 +1602,7 @@ Public Class MainForm
 
             'ファイル←→gridのマッピング
             '画面表示
-            Dim DsGridset As DataSet = New DataSet
-            DsGridset = DataSet0
-            Dim DtGridSet As DataTable = DataSet0.Tables(0)
-            DtGridSet = New DataTable
+            Dim DtGridSet As DataTable = New DataTable
             DtGridSet.Columns.Add("番号", GetType(String))
             DtGridSet.Columns.Add("郵便番号", GetType(String))
             DtGridSet.Columns.Add("住所１", GetType(String))
@@ -1785,10 +1776,7 @@ Public Class MainForm
 
             'ファイル←→gridのマッピング
             '画面表示
-            Dim DsGridset As DataSet = New DataSet
-            DsGridset = DataSet0
-            Dim DtGridSet As DataTable = DataSet0.Tables(0)
-            DtGridSet = New DataTable
+            Dim DtGridSet As DataTable = New DataTable
             DtGridSet.Columns.Add("番号", GetType(String))
             DtGridSet.Columns.Add("郵便番号", GetType(String))
             DtGridSet.Columns.Add("住所１", GetType(String))
