@@ -563,7 +563,7 @@ Public Class MainForm
         Catch ex As Exception
             log.Error(ex.Message)
             MessageBox.Show("エラー番号 : " & Err.Number & vbCrLf & ex.Message, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
-            log.Debug("Abend AtenaKun on btnPrint_Click")
+            log.Debug("Abend AtenaKun on btnListout_Click")
             Application.Exit()
         End Try
 
@@ -2012,7 +2012,7 @@ Public Class MainForm
                     + "申し訳ありませんが『宛名くん』はご利用できません。"
 
                 MessageBox.Show(msg, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                log.Debug("Abend GetGridSet")
+                log.Debug("Abend PutGridGet")
                 Application.Exit()
                 Exit Sub
             End If
