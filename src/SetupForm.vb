@@ -135,8 +135,8 @@ Public Class SetupForm
 
 
         Catch fex As System.IO.IOException
-            ' The existing comment below treats these two error numbers as the file being in use
-            ' by another process. Any other number is shown to the user.
+            ' Error numbers 55 and 57 mean the file is in use by another process. Any other
+            ' number is shown to the user.
             If Err.Number = 55 Or Err.Number = 57 Then
                 ' 上記エラーの場合、他プロセスで使用中なので終了
                 Dim tmpMsgBoxText1 As String = "『宛名くん』の様式設定ファイルが、別プロセスで使用中です。" _
@@ -584,9 +584,7 @@ Public Class SetupForm
             ' Only the first row with this No is removed. For a new layout ("0") nothing is
             ' removed, but the file is still renumbered and rewritten.
             For i As Integer = 0 To tmpTable.Rows.Count - 1
-                ' The column is declared as "No". Lookup by "NO" still resolves, because DataRow
-                ' column names match case-insensitively when unambiguous.
-                If tmpTable.Rows(i)("NO") = Pv_StyleNo Then
+                If tmpTable.Rows(i)("No") = Pv_StyleNo Then
                     tmpTable.Rows.Remove(tmpTable.Rows(i))
                     Exit For
                 End If
@@ -856,7 +854,7 @@ Public Class SetupForm
             ' Every row whose No equals Pv_StyleNo is updated. A new layout matches none and is
             ' added below instead.
             For i As Integer = 0 To tmpTable.Rows.Count - 1
-                If tmpTable.Rows(i)("NO") = Pv_StyleNo Then
+                If tmpTable.Rows(i)("No") = Pv_StyleNo Then
                     tmpTable.Rows(i)("Name") = Trim(txtStyleName.Text)
                     tmpTable.Rows(i)("Item0") = tmpItem(0)
                     tmpTable.Rows(i)("Item1") = tmpItem(1)
