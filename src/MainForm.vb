@@ -456,7 +456,7 @@ Public Class MainForm
             End If
             ' A StyleNo that does not parse leaves Pv_SelectNo at 0, so the lookup is for "000"
             ' and falls back to the default mapping when no such style exists.
-            Dim Work As Boolean = Integer.TryParse(csvDlg.StyleNo, Pv_SelectNo)
+            Integer.TryParse(csvDlg.StyleNo, Pv_SelectNo)
             Pv_SelectFile = csvDlg.FileName
             Pv_TitleFlg = csvDlg.TitleFlg
             csvDlg.Dispose()
@@ -1496,18 +1496,16 @@ Public Class MainForm
             Else
                 ' Each Item value is a 1-based field or column position in the input, and 0 means
                 ' that grid column is not filled. A value that does not parse also becomes 0.
-                Dim wRtn As Boolean
-
-                wRtn = Integer.TryParse(retArray(0)("Item0").ToString, iChk(0))
-                wRtn = Integer.TryParse(retArray(0)("Item1").ToString, iChk(1))
-                wRtn = Integer.TryParse(retArray(0)("Item2").ToString, iChk(2))
-                wRtn = Integer.TryParse(retArray(0)("Item3").ToString, iChk(3))
-                wRtn = Integer.TryParse(retArray(0)("Item4").ToString, iChk(4))
-                wRtn = Integer.TryParse(retArray(0)("Item5").ToString, iChk(5))
-                wRtn = Integer.TryParse(retArray(0)("Item6").ToString, iChk(6))
-                wRtn = Integer.TryParse(retArray(0)("Item7").ToString, iChk(7))
-                wRtn = Integer.TryParse(retArray(0)("Item8").ToString, iChk(8))
-                wRtn = Integer.TryParse(retArray(0)("Item9").ToString, iChk(9))
+                Integer.TryParse(retArray(0)("Item0").ToString, iChk(0))
+                Integer.TryParse(retArray(0)("Item1").ToString, iChk(1))
+                Integer.TryParse(retArray(0)("Item2").ToString, iChk(2))
+                Integer.TryParse(retArray(0)("Item3").ToString, iChk(3))
+                Integer.TryParse(retArray(0)("Item4").ToString, iChk(4))
+                Integer.TryParse(retArray(0)("Item5").ToString, iChk(5))
+                Integer.TryParse(retArray(0)("Item6").ToString, iChk(6))
+                Integer.TryParse(retArray(0)("Item7").ToString, iChk(7))
+                Integer.TryParse(retArray(0)("Item8").ToString, iChk(8))
+                Integer.TryParse(retArray(0)("Item9").ToString, iChk(9))
 
             End If
 
@@ -2048,18 +2046,16 @@ Public Class MainForm
 
             Else
                 '全項目のフラグを取得し組み立て(分割)
-                Dim wRtn As Boolean
-
-                wRtn = Integer.TryParse(rtn(0)("Item0").ToString, iChk(0))
-                wRtn = Integer.TryParse(rtn(0)("Item1").ToString, iChk(1))
-                wRtn = Integer.TryParse(rtn(0)("Item2").ToString, iChk(2))
-                wRtn = Integer.TryParse(rtn(0)("Item3").ToString, iChk(3))
-                wRtn = Integer.TryParse(rtn(0)("Item4").ToString, iChk(4))
-                wRtn = Integer.TryParse(rtn(0)("Item5").ToString, iChk(5))
-                wRtn = Integer.TryParse(rtn(0)("Item6").ToString, iChk(6))
-                wRtn = Integer.TryParse(rtn(0)("Item7").ToString, iChk(7))
-                wRtn = Integer.TryParse(rtn(0)("Item8").ToString, iChk(8))
-                wRtn = Integer.TryParse(rtn(0)("Item9").ToString, iChk(9))
+                Integer.TryParse(rtn(0)("Item0").ToString, iChk(0))
+                Integer.TryParse(rtn(0)("Item1").ToString, iChk(1))
+                Integer.TryParse(rtn(0)("Item2").ToString, iChk(2))
+                Integer.TryParse(rtn(0)("Item3").ToString, iChk(3))
+                Integer.TryParse(rtn(0)("Item4").ToString, iChk(4))
+                Integer.TryParse(rtn(0)("Item5").ToString, iChk(5))
+                Integer.TryParse(rtn(0)("Item6").ToString, iChk(6))
+                Integer.TryParse(rtn(0)("Item7").ToString, iChk(7))
+                Integer.TryParse(rtn(0)("Item8").ToString, iChk(8))
+                Integer.TryParse(rtn(0)("Item9").ToString, iChk(9))
 
             End If
 
