@@ -181,7 +181,6 @@ Public Class MainForm
                 DtGridSet.Columns.Add("備考", GetType(String))
                 DtGridSet.Columns.Add("メールアドレス", GetType(String))
 
-                Dim cntRow As Integer = 0
                 Dim iNoSet As Integer = 0
                 Dim Rownum As Integer = 0
 
@@ -189,7 +188,6 @@ Public Class MainForm
                 'Define値取得
                 Rownum = necItemCount.ATENA_PART
                 For Each lineData As String() In recentData
-                    cntRow += 1
                     Dim row As DataRow
                     row = DtGridSet.NewRow
                     '現在の抽出件数を保持
@@ -1419,8 +1417,6 @@ Public Class MainForm
             Dim AddFlg As Boolean = False
 
             Dim i As Integer = 0
-            Dim iNoSet As Integer = 0
-            Dim cS As Integer = 0
 
             Pv_GridEventFlg = True
 
@@ -1570,7 +1566,6 @@ Public Class MainForm
 
         Try
             Dim i As Integer = 0
-            Dim iNoSet As Integer = 0
             Dim cS As Integer = 0
             Pv_GridEventFlg = True
 
@@ -1638,8 +1633,6 @@ Public Class MainForm
 
             Dim errcnt As Integer = 0
             i = 0
-            iNoSet = 0
-            cS = 0
             Dim cntRow As Integer = 0
 
 
@@ -1749,7 +1742,6 @@ Public Class MainForm
         Try
 
             Dim i As Integer = 0
-            Dim iNoSet As Integer = 0
             Dim cS As Integer = 0
             Pv_GridEventFlg = True
 
@@ -1846,7 +1838,6 @@ Public Class MainForm
 
                         Try
                             i = 0
-                            iNoSet = 0
                             ' cS is the 1-based sheet row. Reading stops at the first row whose
                             ' 住所１ cell is blank or past L_S01_MEISAIS, so rows after a gap are not
                             ' imported.
@@ -2068,11 +2059,7 @@ Public Class MainForm
             Next
 
             Dim sbEx As System.Text.StringBuilder = New System.Text.StringBuilder
-            Dim iTemp As Integer
-            Dim cntCSV As Integer
 
-            cntCSV = 0
-            iTemp = 0
             ' The output width is the highest mapped position, and unmapped positions are written
             ' as empty fields. For example, a style that maps up to field 12 writes 12 fields per
             ' line.

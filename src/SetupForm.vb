@@ -494,8 +494,6 @@ Public Class SetupForm
             Pv_StyleNo = AtenaNoAr(cmbStyleSelect.SelectedIndex)
             Dim tmpRows() As Data.DataRow = tmpTable.Select("No = '" & Pv_StyleNo & "'")
 
-            Dim tmpMode As String = "修正"
-
             If tmpRows.Length = 0 Then
                 '新規
                 If tmpTable.Rows.Count >= 100 Then
@@ -504,7 +502,6 @@ Public Class SetupForm
                     lblErr.Text = "様式の指定数オーバー"
                     Exit Sub
                 End If
-                tmpMode = "登録"
                 ' "0" marks a new layout for btnRegist_Click. It matches no stored No, so the
                 ' update loop there changes nothing and a new row is added.
                 Pv_StyleNo = "0"
