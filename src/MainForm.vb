@@ -2167,7 +2167,7 @@ Public Class MainForm
             Dim i As Integer = 0
 
             'SHEET_LabelBook
-            Dim gya As Integer = 0
+            Dim startRow As Integer = 0
             ' The template workbook is copied over the target first, so the save below always
             ' overwrites an existing file.
             FileCopy(Pv_FullPath & "\" & WelratorConst.AddressBook, filename)
@@ -2190,30 +2190,31 @@ Public Class MainForm
                         xlSheet = xlBook.Worksheets(WelratorConst.ExcelSheet.L_SHEET01)
 
                         Try
-                            gya = WelratorConst.ExcelSheet.L_S01_MEISAIP
+                            startRow = WelratorConst.ExcelSheet.L_S01_MEISAIP
 
-                            ' Each pass copies sheet row gya + i and inserts the copy at that same
-                            ' row, pushing the template row down by one, so the new row keeps the
-                            ' template's formatting. With gya = p, grid row 0 lands on sheet row
-                            ' p, row 1 on p + 1, and so on, always above the moving template row.
+                            ' Each pass copies sheet row startRow + i and inserts the copy at that
+                            ' same row, pushing the template row down by one, so the new row keeps
+                            ' the template's formatting. With startRow = p, grid row 0 lands on
+                            ' sheet row p, row 1 on p + 1, and so on, always above the moving
+                            ' template row.
                             For i = 0 To dgvMeisai.RowCount - 2
                                 '行コピー
-                                xlSheet.Range(CStr(i + gya) & ":" & CStr(i + gya)).Copy
-                                xlSheet.Range(CStr(i + gya) & ":" & CStr(i + gya)).Insert()
+                                xlSheet.Range(CStr(i + startRow) & ":" & CStr(i + startRow)).Copy
+                                xlSheet.Range(CStr(i + startRow) & ":" & CStr(i + startRow)).Insert()
 
-                                xlSheet.Range(WelratorConst.ExcelSheet.L_S01_NO + CStr(i + gya)).Value = dgvMeisai.Item(0, i).Value.ToString
+                                xlSheet.Range(WelratorConst.ExcelSheet.L_S01_NO + CStr(i + startRow)).Value = dgvMeisai.Item(0, i).Value.ToString
                                 ' The leading apostrophe makes Excel store the value as text, so
                                 ' postal codes and other digit strings keep leading zeros and are
                                 ' not turned into numbers or dates.
-                                xlSheet.Range(WelratorConst.ExcelSheet.L_S01_YUBIN + CStr(i + gya)).Value = "'" & dgvMeisai.Item(1, i).Value.ToString
-                                xlSheet.Range(WelratorConst.ExcelSheet.L_S01_ADDR1 + CStr(i + gya)).Value = "'" & dgvMeisai.Item(2, i).Value.ToString
-                                xlSheet.Range(WelratorConst.ExcelSheet.L_S01_ADDR2 + CStr(i + gya)).Value = "'" & dgvMeisai.Item(3, i).Value.ToString
-                                xlSheet.Range(WelratorConst.ExcelSheet.L_S01_ADDR3 + CStr(i + gya)).Value = "'" & dgvMeisai.Item(4, i).Value.ToString
-                                xlSheet.Range(WelratorConst.ExcelSheet.L_S01_ATENA1 + CStr(i + gya)).Value = "'" & dgvMeisai.Item(5, i).Value.ToString
-                                xlSheet.Range(WelratorConst.ExcelSheet.L_S01_ATENA2 + CStr(i + gya)).Value = "'" & dgvMeisai.Item(6, i).Value.ToString
-                                xlSheet.Range(WelratorConst.ExcelSheet.L_S01_ATENA3 + CStr(i + gya)).Value = "'" & dgvMeisai.Item(7, i).Value.ToString
-                                xlSheet.Range(WelratorConst.ExcelSheet.L_S01_BIKOU + CStr(i + gya)).Value = "'" & dgvMeisai.Item(8, i).Value.ToString
-                                xlSheet.Range(WelratorConst.ExcelSheet.L_S01_MAIL + CStr(i + gya)).Value = "'" & dgvMeisai.Item(9, i).Value.ToString
+                                xlSheet.Range(WelratorConst.ExcelSheet.L_S01_YUBIN + CStr(i + startRow)).Value = "'" & dgvMeisai.Item(1, i).Value.ToString
+                                xlSheet.Range(WelratorConst.ExcelSheet.L_S01_ADDR1 + CStr(i + startRow)).Value = "'" & dgvMeisai.Item(2, i).Value.ToString
+                                xlSheet.Range(WelratorConst.ExcelSheet.L_S01_ADDR2 + CStr(i + startRow)).Value = "'" & dgvMeisai.Item(3, i).Value.ToString
+                                xlSheet.Range(WelratorConst.ExcelSheet.L_S01_ADDR3 + CStr(i + startRow)).Value = "'" & dgvMeisai.Item(4, i).Value.ToString
+                                xlSheet.Range(WelratorConst.ExcelSheet.L_S01_ATENA1 + CStr(i + startRow)).Value = "'" & dgvMeisai.Item(5, i).Value.ToString
+                                xlSheet.Range(WelratorConst.ExcelSheet.L_S01_ATENA2 + CStr(i + startRow)).Value = "'" & dgvMeisai.Item(6, i).Value.ToString
+                                xlSheet.Range(WelratorConst.ExcelSheet.L_S01_ATENA3 + CStr(i + startRow)).Value = "'" & dgvMeisai.Item(7, i).Value.ToString
+                                xlSheet.Range(WelratorConst.ExcelSheet.L_S01_BIKOU + CStr(i + startRow)).Value = "'" & dgvMeisai.Item(8, i).Value.ToString
+                                xlSheet.Range(WelratorConst.ExcelSheet.L_S01_MAIL + CStr(i + startRow)).Value = "'" & dgvMeisai.Item(9, i).Value.ToString
 
                             Next
 
